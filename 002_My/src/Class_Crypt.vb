@@ -10,7 +10,7 @@ Imports System.Text
 Public Class Class_Crypt
 
     Private DES As New DESCryptoServiceProvider
-    Private DESKey() As Byte = ASCIIEncoding.ASCII.GetBytes("CHANGEME")
+    Private DESKey() As Byte = ASCIIEncoding.ASCII.GetBytes("ABCDEFGH")
 
     Sub New()
         DES.Key = DESKey

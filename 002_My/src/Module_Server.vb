@@ -7,6 +7,21 @@ Imports System.Timers
 Imports System.Threading
 
 Public Module Module_Server
+    Public Sub Main(ByVal Args() As String)
+        Dim Location As String = Reflection.Assembly.GetExecutingAssembly.Location
+        Try
+            Select Case LCase(If(Args.Length > 0, Args(0), ""))
+                Case "-install"
+                    ManagedInstallerClass.InstallHelper(New String() {Location})
+                Case "-uninstall"
+                    ManagedInstallerClass.InstallHelper(New String() {"/u", Location})
+                Case Else
+                    ServiceBase.Run(New Class_Service)
+            End Select
+        Catch ex As Exception
+            Console.WriteLine(ex.Message)
+        End Try
+    End Sub
     Public Structure ServerInfoType
         Public ServicePort As Integer
         Public ExtendPort As Integer
@@ -56,6 +71,8 @@ Public Module Module_Server
     Public ServerInfo As ServerInfoType
     Public Const ServicePort As Integer = 38000
     Public Const ExtendPort As Integer = 38001
+    Public Const vbSTX As String = Chr(2)
+    Public Const vbETX As String = Chr(3)
     Public UserClassList As Dictionary(Of String, Class_User)
     Public MemoClassList As Dictionary(Of String, Class_Memo)
     Public ExtendClassList As Dictionary(Of String, Class_Extend)
@@ -66,16 +83,16 @@ Public Module Module_Server
 
     Public Sub InitializeService()
         With ServerInfo
-            .ServicePort = ReadRegKey("Software\MibeVia\SelriTo", "ServicePort", ServicePort)
-            .ExtendPort = ReadRegKey("Software\MibeVia\SelriTo", "ExtendPort", ExtendPort)
-            .FileStorageFolder = ReadRegKey("Software\MibeVia\SelriTo", "FileStorage", My.Application.Info.DirectoryPath & ".\Server Data")
-            .ConnectionString = ReadRegKey("Software\MibeVia\SelriTo", "ConnectionString", "server=;database=;uid=;pwd=")
-            .MessengerVersion = ReadRegKey("Software\MibeVia\SelriTo", "MessengerVersion", "")
-            .MessengerURL = ReadRegKey("Software\MibeVia\SelriTo", "MessengerURL", "")
-            .ManagerID = ReadRegKey("Software\MibeVia\SelriTo", "ManagerID", "")
-            .ManagerPassword = Crypt1.DecryptData(ReadRegKey("Software\MibeVia\SelriTo", "ManagerPassword", ""))
-            .SiteName = ReadRegKey("Software\MibeVia\SelriTo", "SiteName", "")
-            .KeepDay = ReadRegKey("Software\MibeVia\SelriTo", "KeepDay", 15)
+            .ServicePort = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ServicePort", ServicePort)
+            .ExtendPort = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ExtendPort", ExtendPort)
+            .FileStorageFolder = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "FileStorage", My.Application.Info.DirectoryPath & ".\Server Data")
+            .ConnectionString = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ConnectionString", "server=;database=;uid=;pwd=")
+            .MessengerVersion = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "MessengerVersion", "")
+            .MessengerURL = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "MessengerURL", "")
+            .ManagerID = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ManagerID", "")
+            .ManagerPassword = Crypt1.DecryptData(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ManagerPassword", ""))
+            .SiteName = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "SiteName", "")
+            .KeepDay = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "KeepDay", 15)
         End With
 
         ServerInfo.ConnectionString = "Data Source = (localdb)\MSSQLLocalDB;Integrated Security=SSPI;AttachDbFileName=" & My.Application.Info.DirectoryPath & "\LanlenixMessenger.mdf"
@@ -186,7 +203,7 @@ Public Module Module_Server
 
             SqlCommand = New Class_Database
             If SqlCommand.Connect Then
-                ServerInfo.KeepDay = ReadRegKey("Software\MibeVia\SelriTo", "KeepDay", 30)
+                ServerInfo.KeepDay = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "KeepDay", 30)
                 If ServerInfo.KeepDay > 0 Then
                     LogMsg = "[" & Format(Now, "yyyy/MM/dd HH:mm:ss") & "] DB 삭제실행 (보존일자:" & ServerInfo.KeepDay & ")"
                     My.Computer.FileSystem.WriteAllText(My.Application.Info.DirectoryPath & ".\Log.Txt", LogMsg & vbCrLf, True)
@@ -218,7 +235,7 @@ Public Module Module_Server
             SqlCommand = Nothing
 
 
-            ServerInfo.KeepDayB = ReadRegKey("Software\MibeVia\SelriTo", "KeepDayB", 730)
+            ServerInfo.KeepDayB = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "KeepDayB", 730)
             If ServerInfo.KeepDayB > 0 Then
                 Dim DelDate As String = Format(DateAdd(DateInterval.Day, -ServerInfo.KeepDayB, Now), "yyyyMMdd000000")
 
@@ -232,7 +249,7 @@ Public Module Module_Server
                 Next
             End If
 
-            ServerInfo.KeepDayC = ReadRegKey("Software\MibeVia\SelriTo", "KeepDayC", 730)
+            ServerInfo.KeepDayC = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "KeepDayC", 730)
             If ServerInfo.KeepDayC > 0 Then
                 Dim DelDate As String = Format(DateAdd(DateInterval.Day, -ServerInfo.KeepDayC, Now), "yyyyMMdd000000")
 
@@ -441,17 +458,17 @@ Public Module Module_Server
 
         ProcessQueue4.Clear()
 
-        For Each User As Class_User In UserClassList.Values
+        For Each User As Class_User In UserClassList.Values.ToArray
             User.Close()
         Next
 
         UserClassList.Clear()
     End Sub
     Public Function GetMessengerVersion() As String
-        GetMessengerVersion = ReadRegKey("Software\MibeVia\SelriTo", "MessengerVersion", "")
+        GetMessengerVersion = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "MessengerVersion", "")
     End Function
     Public Function GetMessengerURL() As String
-        GetMessengerURL = ReadRegKey("Software\MibeVia\SelriTo", "MessengerURL", "")
+        GetMessengerURL = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "MessengerURL", "")
     End Function
     Private Sub ReceiveThread1()
         Do While (True)

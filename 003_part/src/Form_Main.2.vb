@@ -9,7 +9,7 @@ Imports System.Threading
 Partial Public Class Form_Main
     Inherits System.Windows.Forms.Form
 
-    Dim Database As Class_Database
+    Dim Database As New Class_Database
     Public 파일관리서버실행여부 As Boolean
     Public 티톡서버실행여부 As Boolean
 
@@ -111,7 +111,7 @@ Partial Public Class Form_Main
 
             WriteRegKey("Software\LanlenixInfo\LanlenixTogether", "학교명", Trim(Tschool.Text))
             WriteRegKey("Software\LanlenixInfo\LanlenixTogether", "시도명", Trim(sido))
-            WriteRegKeyUser("Software\LanlenixInfo\LanlenixTogether", "MessengerServerIP", Trim(ipTextBox.Text))
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogether", "MessengerServerIP", Trim(ipTextBox.Text))
 
         End With
 
@@ -222,7 +222,7 @@ Partial Public Class Form_Main
             Ok_Button_Click(sender, e)
             Application.DoEvents()
             ' Written before 저장여부 is checked, so it is set even when saving failed.
-            WriteRegKeyUser("Software\LanlenixInfo\LanlenixTogether", "WebServerUsing", False)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogether", "WebServerUsing", False)
             If 저장여부 = False Then
                 Return
             End If
@@ -404,8 +404,8 @@ Partial Public Class Form_Main
     ''' </summary>
     Private Sub GetVersionFromRegistry()
 
-        ' An empty machine name opens the local machine's hive.
-        Using ndpKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "").OpenSubKey("SOFTWARE\Microsoft\NET Framework Setup\NDP\")
+        ' Opens the local machine's hive.
+        Using ndpKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\NET Framework Setup\NDP\")
             Label13.Text = ""
             ' .NET Framework에 대한 서브키를 검사하여 해당 Version 문자열을 포함하고 있다면
             For Each versionKeyName As String In ndpKey.GetSubKeyNames()

@@ -251,14 +251,14 @@ Partial Public Class Form_Main
 
         If 닷넷설치여부 = False Then
             DownName = "닷넷"
-            FormDown.ShowDialog(Me)
+            Form_Down.ShowDialog(Me)
         End If
         '[ 로컬디비 체크 ]===============================
 
         Dim dbSearchFolder As String = "c:\Program Files\Microsoft SQL Server\120\Tools\Binn\SqlLocalDB.exe"
         If Not File.Exists(dbSearchFolder) Then
             DownName = "로컬디비"
-            FormDown.ShowDialog(Me)
+            Form_Down.ShowDialog(Me)
 
         End If
 
@@ -268,7 +268,7 @@ Partial Public Class Form_Main
 
         If Dir$(APPDB, Microsoft.VisualBasic.FileAttribute.Normal) = "" Or Dir$(APPDBLDF, Microsoft.VisualBasic.FileAttribute.Normal) = "" Then
             DownName = "디비"
-            FormDown.ShowDialog(Me)
+            Form_Down.ShowDialog(Me)
 
         Else
             디비설치여부 = True
@@ -392,7 +392,7 @@ Partial Public Class Form_Main
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         DownName = "로컬디비"
-        FormDown.ShowDialog(Me)
+        Form_Down.ShowDialog(Me)
     End Sub
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
@@ -409,11 +409,11 @@ Partial Public Class Form_Main
         If AutoStartCheck.Checked = True Then
 
             WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "AutoStart", True)
-            WriteRegKeyAuto("Software\Microsoft\Windows\CurrentVersion\Run", "LanlenixTogether", Process.GetCurrentProcess().MainModule.FileName)
+            WriteRegKey("Software\Microsoft\Windows\CurrentVersion\Run", "LanlenixTogether", Process.GetCurrentProcess().MainModule.FileName)
 
         Else
             WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "AutoStart", False)
-            DeleteRegKeyAuto("Software\Microsoft\Windows\CurrentVersion\Run", "LanlenixTogether")
+            DeleteRegKey("Software\Microsoft\Windows\CurrentVersion\Run", "LanlenixTogether")
         End If
         StopA()
         Me.Close()
@@ -562,6 +562,6 @@ Partial Public Class Form_Main
 
     Private Sub Button7_Click_1(sender As Object, e As EventArgs) Handles Button7.Click
         DownName = "닷넷"
-        FormDown.ShowDialog(Me)
+        Form_Down.ShowDialog(Me)
     End Sub
 End Class

@@ -367,7 +367,7 @@ Partial Public Class Form_Main
                         WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "IsResi", Label22.Text)
 
                         Dim maker As String
-                        maker = ReadReg("Software\LanlenixInfo\LanlenixTogether", "LoginID", "")
+                        maker = ReadRegKey("Software\LanlenixInfo\LanlenixTogether", "LoginID", "")
 
                         Dim o_SQL1 As String
 

@@ -11,14 +11,14 @@ Partial Public Class Form_Main
     Private Sub AutoStartCheck_Click(sender As Object, e As EventArgs) Handles AutoStartCheck.Click
         If AutoStartCheck.Checked Then
             WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "AutoStart", True)
-            WriteRegKeyAuto("Software\Microsoft\Windows\CurrentVersion\Run", "LanlenixTogetherServer", Process.GetCurrentProcess.MainModule.FileName)
-            WriteRegKeyAuto("Software\Microsoft\Windows\CurrentVersion\Run", "TdriveServer", Application.StartupPath + ".\Lanlenix-T-Drive-server.exe")
-            WriteRegKeyUser("Software\LanlenixInfo\TdriveServer", "AutoStart-f", True)
+            WriteRegKey("Software\Microsoft\Windows\CurrentVersion\Run", "LanlenixTogetherServer", Process.GetCurrentProcess.MainModule.FileName)
+            WriteRegKey("Software\Microsoft\Windows\CurrentVersion\Run", "TdriveServer", Application.StartupPath + ".\Lanlenix-T-Drive-server.exe")
+            WriteRegKey("Software\LanlenixInfo\TdriveServer", "AutoStart-f", True)
         Else
             WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "AutoStart", False)
-            WriteRegKeyUser("Software\LanlenixInfo\TdriveServer", "AutoStart-f", False)
-            DeleteRegKeyAuto("Software\Microsoft\Windows\CurrentVersion\Run", "LanlenixTogetherServer")
-            DeleteRegKeyAuto("Software\Microsoft\Windows\CurrentVersion\Run", "TdriveServer")
+            WriteRegKey("Software\LanlenixInfo\TdriveServer", "AutoStart-f", False)
+            DeleteRegKey("Software\Microsoft\Windows\CurrentVersion\Run", "LanlenixTogetherServer")
+            DeleteRegKey("Software\Microsoft\Windows\CurrentVersion\Run", "TdriveServer")
         End If
     End Sub
 

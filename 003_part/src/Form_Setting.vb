@@ -104,15 +104,15 @@ Public Class Form_Setting
             ' MaxLength 2 caps the input at 99.
             If .xHour < 0 Or .xHour > 23 Then .xHour = 0
             If .xMin < 0 Or .xMin > 59 Then .xMin = 0
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xSource", .xSource)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xBackup", .xBackup)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xUseLast", .xUseLast)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xLastDay", .xLastDay)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xUseOver", .xUseOver)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xUseAuto", .xUseAuto)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xWeek", .xWeek)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xHour", .xHour)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xMin", .xMin)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xSource", .xSource)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xBackup", .xBackup)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xUseLast", .xUseLast)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xLastDay", .xLastDay)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xUseOver", .xUseOver)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xUseAuto", .xUseAuto)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xWeek", .xWeek)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xHour", .xHour)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xMin", .xMin)
             ShowMessageBox(Me, "알림", "설정을 저장했습니다.", "", True)
         End With
         Me.Close()
@@ -145,15 +145,15 @@ Public Class Form_Setting
             .xMin = Val(Text_05.Text)
             If .xHour < 0 Or .xHour > 23 Then .xHour = 0
             If .xMin < 0 Or .xMin > 59 Then .xMin = 0
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xSource", .xSource)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xBackup", .xBackup)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xUseLast", .xUseLast)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xLastDay", .xLastDay)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xUseOver", .xUseOver)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xUseAuto", .xUseAuto)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xWeek", .xWeek)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xHour", .xHour)
-            WriteRegKey("Software\MibeVia\LanlenixTogetherServer", "xMin", .xMin)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xSource", .xSource)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xBackup", .xBackup)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xUseLast", .xUseLast)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xLastDay", .xLastDay)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xUseOver", .xUseOver)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xUseAuto", .xUseAuto)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xWeek", .xWeek)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xHour", .xHour)
+            WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xMin", .xMin)
             ' The settings are written before the backup form opens so that it runs with them.
             ' ShowDialog throws on a form that is already visible, hence the check.
             If Not Form_Backup.Visible Then Form_Backup.ShowDialog(Me)

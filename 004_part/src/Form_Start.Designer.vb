@@ -36,6 +36,7 @@ Partial Class Form_Start
         Me.Label_01 = New System.Windows.Forms.Label()
         Me.Timer_01 = New System.Windows.Forms.Timer(Me.components)
         Me.Ux_01 = New Ux_Button()
+        Me.Ux_02 = New Ux_Button()
         Me.Panel_Out.SuspendLayout()
         Me.Panel_00.SuspendLayout()
         Me.Panel_01.SuspendLayout()
@@ -168,6 +169,7 @@ Partial Class Form_Start
         'Panel_Title
         '
         Me.Panel_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(74, Byte), Integer), CType(CType(74, Byte), Integer), CType(CType(74, Byte), Integer))
+        Me.Panel_Title.Controls.Add(Me.Ux_02)
         Me.Panel_Title.Controls.Add(Me.Ux_01)
         Me.Panel_Title.Controls.Add(Me.Label_01)
         Me.Panel_Title.Dock = System.Windows.Forms.DockStyle.Top
@@ -211,6 +213,19 @@ Partial Class Form_Start
         Me.Ux_01.UxText = ""
         Me.Ux_01.UxUp = Resource_UI.닫기1
         '
+        'Ux_02
+        '
+        Me.Ux_02.BackColor = System.Drawing.Color.FromArgb(CType(CType(74, Byte), Integer), CType(CType(74, Byte), Integer), CType(CType(74, Byte), Integer))
+        Me.Ux_02.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.Ux_02.Dock = System.Windows.Forms.DockStyle.Right
+        Me.Ux_02.ForeColor = System.Drawing.Color.White
+        Me.Ux_02.Location = New System.Drawing.Point(196, 0)
+        Me.Ux_02.Name = "Ux_02"
+        Me.Ux_02.Size = New System.Drawing.Size(50, 32)
+        Me.Ux_02.TabIndex = 6
+        Me.Ux_02.UxLock = False
+        Me.Ux_02.UxText = "설정"
+        '
         'Form_Start
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
@@ -238,6 +253,7 @@ Partial Class Form_Start
     Friend WithEvents Panel_Title As System.Windows.Forms.Panel
     Friend WithEvents Label_01 As System.Windows.Forms.Label
     Friend WithEvents Ux_01 As Ux_Button
+    Friend WithEvents Ux_02 As Ux_Button
     Friend WithEvents Panel_00 As System.Windows.Forms.Panel
     Friend WithEvents Panel_01 As System.Windows.Forms.Panel
     Friend WithEvents Button_03 As System.Windows.Forms.Button

@@ -18,6 +18,9 @@ Partial Public Class Form_Start
     Private Sub Ux_01_UxClick(sender As Object) Handles Ux_01.UxClick
         Me.Close()
     End Sub
+    Private Sub Ux_02_UxClick(sender As Object) Handles Ux_02.UxClick
+        Form_Config.ShowDialog(Me)
+    End Sub
     Private Sub Label_Title_MouseMove(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles Label_01.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then Module_App.xDrag(Handle)
     End Sub

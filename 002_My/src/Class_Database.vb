@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 
-Public Class Class_DB
+Public Class Class_Database
     Public DBConnection As SqlConnection
     Public DBCommand As SqlCommand
     Public DBReader As SqlDataReader

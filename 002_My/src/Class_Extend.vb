@@ -1,0 +1,26 @@
+Imports System.Net.Sockets
+
+''' <summary>
+''' One client on ExtendPort, kept in ExtendClassList under its address while it is connected; its
+''' frames are served like those on ServicePort.
+''' </summary>
+Public Class Class_Extend
+    Inherits Class_User
+
+    Private ReadOnly Key As String
+
+    Public Sub New(ByVal ClientSocket As Socket)
+        MyBase.New(ClientSocket)
+        Key = ClientSocket.RemoteEndPoint.ToString
+        SyncLock ExtendClassList
+            ExtendClassList(Key) = Me
+        End SyncLock
+    End Sub
+
+    Public Overrides Sub Close()
+        MyBase.Close()
+        SyncLock ExtendClassList
+            ExtendClassList.Remove(Key)
+        End SyncLock
+    End Sub
+End Class

@@ -1,0 +1,10 @@
+#!/usr/bin/env bash
+# Builds everything and runs the tests of the three programs (under X: set DISPLAY).
+set -e
+cd "$(dirname "$0")"
+bash build.sh
+export MONO_IOMAP=all http_proxy=http://127.0.0.1:8088
+pgrep -f "WebHost.exe 8088" >/dev/null || (mono out/stubs/WebHost.exe 8088 out/web &)
+mkdir -p "$HOME/dravazo" && ln -sfn dravazo "$HOME/dravazo."
+cd out/server
+mono xunit.console.exe Manager.Tests.dll Server.Tests.dll ../recorder/Recorder.Tests.dll -parallel none
