@@ -4,7 +4,10 @@ set -e
 cd "$(dirname "$0")"
 bash build.sh
 export MONO_IOMAP=all http_proxy=http://127.0.0.1:8088
+pkill -f "mono-service.exe.*LanlenixTogetherServer" || true
 pgrep -f "WebHost.exe 8088" >/dev/null || (mono out/stubs/WebHost.exe 8088 out/web &)
 mkdir -p "$HOME/dravazo" && ln -sfn dravazo "$HOME/dravazo."
 cd out/server
-mono xunit.console.exe Manager.Tests.dll Server.Tests.dll ../recorder/Recorder.Tests.dll -parallel none
+for tests in Manager.Tests.dll Server.Tests.dll ../recorder/Recorder.Tests.dll; do
+  mono xunit.console.exe "$tests" -parallel none -noshadow
+done

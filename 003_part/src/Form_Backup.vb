@@ -48,7 +48,7 @@ Public Class Form_Backup
         ServiceStart("LanlenixTogetherServer")
 
         Label_04.Text = "백업을 완료했습니다."
-        Me.Close()
+        Me.BeginInvoke(New MethodInvoker(AddressOf Close))
 
     End Sub
 

@@ -2,20 +2,53 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Runs a form's private handler as a click would, and answers every message box and question box
-''' that it opens (a question with Yes).
+''' that it opens (a question with Yes), and any MsgBox.
 ''' </summary>
 Module Module_Test
+    Private UI As Form
+
+    ''' <summary>
+    ''' Runs a test's body on the one thread that holds every window of the tests.
+    ''' </summary>
+    Public Sub OnUI(ByVal Body As Action)
+        If UI Is Nothing Then
+            Dim Ready As New Threading.ManualResetEvent(False)
+            Dim Pump As New Threading.Thread(Sub()
+                                                  UI = New Form
+                                                  Dim Handle As IntPtr = UI.Handle
+                                                  Ready.Set()
+                                                  Application.Run()
+                                              End Sub)
+            Pump.IsBackground = True
+            Pump.Start()
+            Ready.WaitOne()
+        End If
+        UI.Invoke(Body)
+    End Sub
+
+    ''' <summary>
+    ''' A main window whose timers stay still, so that no tick of one test runs into another.
+    ''' </summary>
+    Public Function NewMain() As Form_Main
+        Dim Main As New Form_Main
+        Main.Timer1.Stop()
+        Main.Timer2.Stop()
+        Main.Timer3.Stop()
+        Return Main
+    End Function
+
     Public Sub Click(ByVal Target As Form, ByVal Handler As String)
         Dim Answerer As New Timer With {.Interval = 100}
         AddHandler Answerer.Tick, Sub()
                                       For Each Box As Form In Application.OpenForms.Cast(Of Form).ToArray
                                           If TypeOf Box Is Form_QuetionBox Then CType(Box, Form_QuetionBox).Result = True
-                                          If TypeOf Box Is Form_MessageBox OrElse TypeOf Box Is Form_QuetionBox Then Box.Close()
+                                          If TypeOf Box Is Form_MessageBox OrElse TypeOf Box Is Form_QuetionBox OrElse Box.GetType.Name = "MessageBoxForm" Then Box.Close()
                                       Next
                                   End Sub
         Answerer.Start()
         Try
-            Target.GetType.GetMethod(Handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(Target, New Object() {Nothing, EventArgs.Empty})
+            Dim Method As MethodInfo = Target.GetType.GetMethod(Handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+            Method.Invoke(Target, If(Method.GetParameters.Length = 0, Nothing, New Object() {Nothing, EventArgs.Empty}))
         Finally
             Answerer.Dispose()
         End Try

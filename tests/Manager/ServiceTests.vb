@@ -1,0 +1,170 @@
+Imports System.IO
+Imports System.Net.Sockets
+Imports System.ServiceProcess
+Imports System.Text
+Imports Xunit
+
+Public Class ServiceTests
+    Private Const Run As String = "Software\Microsoft\Windows\CurrentVersion\Run"
+    Private ReadOnly Log As String = Path.Combine(Application.StartupPath, "Companion.log")
+    Private ReadOnly Service As New ServiceController("LanlenixTogetherServer")
+
+    Private Shared Function Ready() As Form_Main
+        Initialize()
+        Dim Main As Form_Main = NewMain()
+        With Main
+            .Tschool.Text = "한빛초등학교"
+            .시도.Text = "서울"
+            .TextBox1.Text = "server=db"
+            .TextBox2.Text = Application.StartupPath & "\Server Data"
+            .TextBox3.Text = "38000"
+            .TextBox6.Text = "38001"
+            .TextBox8.Text = "Administrator"
+            .TextBox7.Text = "비밀1234"
+            .ipTextBox.Text = "127.0.0.1"
+        End With
+        Return Main
+    End Function
+
+    ''' <summary>
+    ''' Sends frames on one connection to the server, as the manager's Class_Database does, and returns
+    ''' the last answer.
+    ''' </summary>
+    Private Shared Function Ask(ByVal ParamArray Frames() As String) As String
+        Using Client As New TcpClient("127.0.0.1", 38000)
+            Dim Answer As New List(Of Byte)
+            For Each Frame As String In Frames
+                Dim Data() As Byte = Encoding.UTF8.GetBytes("MC" & Mid(Frame, 1, 2) & EncryptData(Mid(Frame, 3)) & Chr(127))
+                Client.GetStream.Write(Data, 0, Data.Length)
+            Next
+            Client.ReceiveTimeout = 5000
+            Do
+                Dim Value As Integer = Client.GetStream.ReadByte
+                If Value = 127 Then Exit Do
+                Answer.Add(CByte(Value))
+            Loop
+            Dim Text As String = Encoding.UTF8.GetString(Answer.ToArray)
+            Return Mid(Text, 3, 3) & DecryptData(Mid(Text, 6))
+        End Using
+    End Function
+
+    Private Function Launched(ByVal ParamArray Names() As String) As String
+        Dim Limit As Date = Now.AddSeconds(10)
+        Dim Text As String = ""
+        Do
+            If File.Exists(Log) Then Text = File.ReadAllText(Log)
+            If Names.All(Function(Name) Text.Contains(Name)) OrElse Now > Limit Then Return Text
+            Threading.Thread.Sleep(200)
+        Loop
+    End Function
+
+    <Fact>
+    Public Sub StartIsRefusedUntilTheLicenceCheckPasses()
+        OnUI(Sub()
+            Dim Main As Form_Main = Ready()
+            Main.TextBox7.Text = "등록번호"
+            Click(Main, "Button10_Click")
+            Assert.Equal("현재상태: 미등록", Main.Label22.Text)
+            Click(Main, "sButton_Click")
+            Assert.Equal(ServiceControllerStatus.Stopped, Service.Status)
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StartsChecksAndStopsTheServerThroughItsServiceController()
+        OnUI(Sub()
+            File.Delete(Log)
+            Dim Main As Form_Main = Ready()
+            Main.Label22.Text = "현재상태: 등록완료"
+            Click(Main, "sButton_Click")
+            Assert.Equal(ServiceControllerStatus.Running, Service.Status)
+            Assert.False(Main.sButton.Enabled)
+            Assert.Equal("DB연결실패", Main.Label_Status.Text)
+
+            Dim Database As New Class_Database
+            MessengerServerIP = "127.0.0.1"
+            Assert.True(Database.ServerConnect)
+            Assert.False(Database.Connect)
+            Database.ServerDisconnect()
+            Assert.Equal("MX1", Ask("MX" & "Administrator" & Chr(2) & "비밀1234"))
+            Assert.Equal("MX0", Ask("MX" & "Administrator" & Chr(2) & "1234"))
+            Assert.Equal("MA0", Ask("ZZ" & "unknown", "MA"))
+
+            Main.Label_Status.Text = "연결됨"
+            Click(Main, "Button19_Click")
+            Assert.Equal("DB연결실패", Main.Label_Status.Text)
+
+            Click(Main, "Button1_Click")
+            Click(Main, "Button6_Click")
+            Click(Main, "Button12_Click_1")
+            Dim Names() As String = {"Lanlenix-T-Drive-server.exe", "T-Talk-Server.exe", "LanlenixTogether_exe.exe", "LanlenixTogetherUserManager.exe", "LanlenixTogetherRemote.exe"}
+            Dim Launches As String = Launched(Names)
+            For Each Name As String In Names
+                Assert.Contains(Name, Launches)
+            Next
+
+            Click(Main, "eButton_Click")
+            Assert.Equal(ServiceControllerStatus.Stopped, Service.Status)
+            Assert.Equal("중지됨", Main.Label_Status.Text)
+            Assert.ThrowsAny(Of SocketException)(Sub() Call New TcpClient("127.0.0.1", 38000).Close())
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BackupCopiesTheSourceWhileTheServerRestarts()
+        OnUI(Sub()
+            Initialize()
+            Dim Source As String = Path.Combine(Path.GetTempPath, "backup-source")
+            Directory.CreateDirectory(Path.Combine(Source, "sub"))
+            File.WriteAllText(Path.Combine(Source, "new.txt"), "new")
+            File.WriteAllText(Path.Combine(Source, "sub", "inner.txt"), "inner")
+            File.WriteAllText(Path.Combine(Source, "old.txt"), "old")
+            File.SetLastWriteTime(Path.Combine(Source, "old.txt"), Now.AddDays(-30))
+            Service.Start()
+            Service.WaitForStatus(ServiceControllerStatus.Running, New TimeSpan(0, 0, 30))
+
+            For Each UseLast As Boolean In {False, True}
+                Dim Target As String = Path.Combine(Path.GetTempPath, "backup-" & UseLast.ToString)
+                If Directory.Exists(Target) Then Directory.Delete(Target, True)
+                Directory.CreateDirectory(Target)
+                ServerInfo.xSource = Source
+                ServerInfo.xBackup = Target
+                ServerInfo.xUseLast = UseLast
+                ServerInfo.xLastDay = 7
+                Dim Backup As New Form_Backup
+                Backup.ShowDialog()
+                Assert.Equal("new", File.ReadAllText(Path.Combine(Target, "new.txt")))
+                Assert.Equal("inner", File.ReadAllText(Path.Combine(Target, "sub", "inner.txt")))
+                Assert.Equal(Not UseLast, File.Exists(Path.Combine(Target, "old.txt")))
+                Assert.Equal(ServiceControllerStatus.Running, Service.Status)
+            Next
+            Service.Stop()
+            Service.WaitForStatus(ServiceControllerStatus.Stopped, New TimeSpan(0, 0, 30))
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AutoStartWritesAndDeletesTheRunValues()
+        OnUI(Sub()
+            Initialize()
+            Dim Main As Form_Main = NewMain()
+            Main.AutoStartCheck.Checked = True
+            Click(Main, "AutoStartCheck_Click")
+            Assert.NotNull(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Run).GetValue("LanlenixTogetherServer"))
+            Assert.NotNull(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Run).GetValue("TdriveServer"))
+            Main.AutoStartCheck.Checked = False
+            Click(Main, "AutoStartCheck_Click")
+            Assert.Null(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Run).GetValue("LanlenixTogetherServer"))
+            Assert.Null(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Run).GetValue("TdriveServer"))
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NoUpdateWhenTheServedVersionEqualsMyver()
+        OnUI(Sub()
+            File.Delete(Log)
+            Click(NewMain(), "서버업데이트")
+            Assert.DoesNotContain("TogetherServerUpdater2.exe", Launched())
+        End Sub)
+    End Sub
+End Class
