@@ -73,6 +73,13 @@ Public Class Class_User
             UserSocket.Close()
         Catch
         End Try
+        Leave()
+    End Sub
+
+    ''' <summary>
+    ''' Drops this connection from UserClassList, unless another one of its user took its place.
+    ''' </summary>
+    Public Sub Leave()
         SyncLock UserClassList
             If UserClassList.ContainsKey(UserID) AndAlso UserClassList(UserID) Is Me Then UserClassList.Remove(UserID)
         End SyncLock

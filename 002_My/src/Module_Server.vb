@@ -264,7 +264,7 @@ Public Module Module_Server
             End If
         End If
     End Sub
-    Private Sub SendMemo(ByVal MemoID As String, ByVal SenderID As String, ByVal MemoTitle As String, ByVal MemoData As String, ByVal FontInfo As String, ByVal DestinationID As String, ByVal FileName As String, ByVal L5 As String)
+    Public Sub SendMemo(ByVal MemoID As String, ByVal SenderID As String, ByVal MemoTitle As String, ByVal MemoData As String, ByVal FontInfo As String, ByVal DestinationID As String, ByVal FileName As String, ByVal L5 As String)
         Dim SqlCommand As New Class_Database
         Dim DestinationList() As String
         Dim Sql As String
@@ -863,18 +863,6 @@ Public Module Module_Server
             WriteConvert()
         End If
     End Sub
-    Private Function IsInsideFolder(ByVal BaseFolder As String, ByVal TargetPath As String) As Boolean
-        Try
-            If String.IsNullOrEmpty(BaseFolder) Then
-                BaseFolder = "."
-            End If
-            Dim BasePath As String = System.IO.Path.GetFullPath(BaseFolder).TrimEnd("\"c, "/"c) & "\"
-            Dim FullPath As String = System.IO.Path.GetFullPath(TargetPath)
-            Return FullPath.StartsWith(BasePath, StringComparison.OrdinalIgnoreCase)
-        Catch
-            Return False
-        End Try
-    End Function
     Private Sub UpdateSend(ByVal ID As String, ByVal Filename As String)
         Dim SqlCommand As New Class_Database
         If SqlCommand.Connect Then

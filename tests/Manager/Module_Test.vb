@@ -27,6 +27,28 @@ Module Module_Test
     End Sub
 
     ''' <summary>
+    ''' Sends frames on one connection to a port, as the manager's Class_Database does to the server, and returns
+    ''' the last answer.
+    ''' </summary>
+    Public Function Ask(ByVal Port As Integer, ByVal ParamArray Frames() As String) As String
+        Using Client As New Net.Sockets.TcpClient("127.0.0.1", Port)
+            Dim Answer As New List(Of Byte)
+            For Each Frame As String In Frames
+                Dim Data() As Byte = System.Text.Encoding.UTF8.GetBytes("MC" & Mid(Frame, 1, 2) & EncryptData(Mid(Frame, 3)) & Chr(127))
+                Client.GetStream.Write(Data, 0, Data.Length)
+            Next
+            Client.ReceiveTimeout = 5000
+            Do
+                Dim Value As Integer = Client.GetStream.ReadByte
+                If Value = 127 Then Exit Do
+                Answer.Add(CByte(Value))
+            Loop
+            Dim Text As String = System.Text.Encoding.UTF8.GetString(Answer.ToArray)
+            Return Mid(Text, 3, 3) & DecryptData(Mid(Text, 6))
+        End Using
+    End Function
+
+    ''' <summary>
     ''' A main window whose timers stay still, so that no tick of one test runs into another.
     ''' </summary>
     Public Function NewMain() As Form_Main

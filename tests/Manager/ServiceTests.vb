@@ -26,28 +26,6 @@ Public Class ServiceTests
         Return Main
     End Function
 
-    ''' <summary>
-    ''' Sends frames on one connection to the server, as the manager's Class_Database does, and returns
-    ''' the last answer.
-    ''' </summary>
-    Private Shared Function Ask(ByVal ParamArray Frames() As String) As String
-        Using Client As New TcpClient("127.0.0.1", 38000)
-            Dim Answer As New List(Of Byte)
-            For Each Frame As String In Frames
-                Dim Data() As Byte = Encoding.UTF8.GetBytes("MC" & Mid(Frame, 1, 2) & EncryptData(Mid(Frame, 3)) & Chr(127))
-                Client.GetStream.Write(Data, 0, Data.Length)
-            Next
-            Client.ReceiveTimeout = 5000
-            Do
-                Dim Value As Integer = Client.GetStream.ReadByte
-                If Value = 127 Then Exit Do
-                Answer.Add(CByte(Value))
-            Loop
-            Dim Text As String = Encoding.UTF8.GetString(Answer.ToArray)
-            Return Mid(Text, 3, 3) & DecryptData(Mid(Text, 6))
-        End Using
-    End Function
-
     Private Function Launched(ByVal ParamArray Names() As String) As String
         Dim Limit As Date = Now.AddSeconds(10)
         Dim Text As String = ""
@@ -86,9 +64,9 @@ Public Class ServiceTests
             Assert.True(Database.ServerConnect)
             Assert.False(Database.Connect)
             Database.ServerDisconnect()
-            Assert.Equal("MX1", Ask("MX" & "Administrator" & Chr(2) & "비밀1234"))
-            Assert.Equal("MX0", Ask("MX" & "Administrator" & Chr(2) & "1234"))
-            Assert.Equal("MA0", Ask("ZZ" & "unknown", "MA"))
+            Assert.Equal("MX1", Ask(38000, "MX" & "Administrator" & Chr(2) & "비밀1234"))
+            Assert.Equal("MX0", Ask(38000, "MX" & "Administrator" & Chr(2) & "1234"))
+            Assert.Equal("MA0", Ask(38000, "ZZ" & "unknown", "MA"))
 
             Main.Label_Status.Text = "연결됨"
             Click(Main, "Button19_Click")

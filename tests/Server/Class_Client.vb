@@ -8,11 +8,27 @@ Imports System.Text
 Public Class Class_Client
     Private ReadOnly Connection As New TcpClient
     Private ReadOnly Crypt As New Class_Crypt
+    Public User As Class_User
 
     Public Sub New(ByVal Port As Integer)
         Connection.Connect("127.0.0.1", Port)
         Connection.ReceiveTimeout = 5000
     End Sub
+
+    ''' <summary>
+    ''' A client whose server side is a Class_User on line as UserID, as a login would leave it.
+    ''' </summary>
+    Public Shared Function OnLine(ByVal UserID As String) As Class_Client
+        Dim Listener As New TcpListener(Net.IPAddress.Loopback, 0)
+        Listener.Start()
+        Dim Client As New Class_Client(CType(Listener.LocalEndpoint, Net.IPEndPoint).Port)
+        Client.User = New Class_User(Listener.AcceptSocket) With {.UserID = UserID}
+        Listener.Stop()
+        SyncLock UserClassList
+            UserClassList(UserID) = Client.User
+        End SyncLock
+        Return Client
+    End Function
 
     Public Sub Send(ByVal Command As String, Optional ByVal Payload As String = "")
         Dim Data() As Byte = Encoding.UTF8.GetBytes("UC" & Command & Crypt.EncryptData(Payload) & Chr(127))

@@ -1,0 +1,31 @@
+Imports Xunit
+
+Public Class FileTests
+    <Fact>
+    Public Sub AFileIsUploadedListedDownloadedWholeAndDeleted()
+        StartServer()
+        Dim Client As New Class_Client(TestPort)
+        Dim Content(PieceSize + 10) As Byte
+        Call New Random(3).NextBytes(Content)
+        Assert.Equal("TD1", Client.Ask("TD", "자료"))
+        Assert.Equal("TA1", Client.Ask("TA", "자료\보고서.bin" & Chr(2) & "0" & Chr(2) & Convert.ToBase64String(Content, 0, PieceSize)))
+        Assert.Equal("TA1", Client.Ask("TA", "자료\보고서.bin" & Chr(2) & PieceSize & Chr(2) & Convert.ToBase64String(Content, PieceSize, 11)))
+        Assert.StartsWith("WA1보고서.bin" & Chr(3) & Content.Length & Chr(3), Client.Ask("WA", "자료"))
+
+        Dim Back As New List(Of Byte)
+        Do
+            Dim Piece As String = Client.Ask("TB", "자료\보고서.bin" & Chr(2) & Back.Count)
+            If Piece = "TB1" Then Exit Do
+            Back.AddRange(Convert.FromBase64String(Mid(Piece, 4)))
+        Loop
+        Assert.Equal(Content, Back.ToArray)
+
+        Assert.Equal("TC1", Client.Ask("TC", "자료\보고서.bin"))
+        Assert.Equal("WA1", Client.Ask("WA", "자료"))
+        Assert.Equal("TC0", Client.Ask("TC", "자료\보고서.bin"))
+        Assert.Equal("TA0", Client.Ask("TA", "..\밖.bin" & Chr(2) & "0" & Chr(2) & "AAAA"))
+        Assert.Equal("TE0", Client.Ask("TE", "..\밖.bin"))
+        Assert.Equal("XA0", Client.Ask("XA"))
+        Client.Close()
+    End Sub
+End Class

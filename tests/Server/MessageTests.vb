@@ -1,0 +1,40 @@
+Imports Xunit
+
+Public Class MessageTests
+    <Fact>
+    Public Sub AMessageIsRelayedToTheUserOnLineAndToNoOneElse()
+        StartServer()
+        Dim Sender As Class_Client = Class_Client.OnLine("talk-a")
+        Dim Recipient As Class_Client = Class_Client.OnLine("talk-b")
+        Sender.Send("AQ", "talk-b" & Chr(3) & "nobody" & Chr(2) & "talk-a" & Chr(2) & "반가워요")
+        Assert.Equal("AQ1" & "talk-b" & Chr(3) & "nobody" & Chr(2) & "talk-a" & Chr(2) & "반가워요", Recipient.Receive)
+        Sender.Send("SC", "nobody" & Chr(2) & "edit")
+        Assert.Equal("AA1", Sender.Ask("AA"))
+        Sender.Send("BF", "talk-b" & Chr(2) & "typing")
+        Assert.Equal("BF1" & "talk-b" & Chr(2) & "typing", Recipient.Receive)
+        Sender.Close()
+        Recipient.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ADocumentUpdateGoesToTheOthersWhoHaveItOpen()
+        StartServer()
+        Dim Writer As Class_Client = Class_Client.OnLine("doc-a")
+        Dim Reader As Class_Client = Class_Client.OnLine("doc-b")
+        Reader.Send("UA", "문서7" & Chr(2) & "열기")
+        Writer.Send("UA", "문서7" & Chr(2) & "고침")
+        Assert.Equal("UA1" & "문서7" & Chr(2) & "고침", Reader.Receive)
+        Writer.Close()
+        Reader.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SavedDialogsFailWithoutTheDatabase()
+        StartServer()
+        Dim Client As Class_Client = Class_Client.OnLine("dialog-a")
+        For Each Command As String In {"DA", "DB", "DC"}
+            Assert.Equal(Command & "0", Client.Ask(Command, "1" & Chr(2) & "대화"))
+        Next
+        Client.Close()
+    End Sub
+End Class
