@@ -1,7 +1,7 @@
 ' Stand-in for the Windows Service Control Manager (System.ServiceProcess.ServiceController), used off Windows.
 ' A service counts as installed when <name>.exe stands in the program's folder; Start runs it under mono-service
 ' with the lock file <name>.lock, Stop sends it SIGTERM (its OnStop runs), and Status reads the lock file's process,
-' which counts as start-pending for its first two seconds, while the service's OnStart runs. Mono writes registry
+' which counts as start-pending for its first three seconds, while the service's OnStart runs. Mono writes registry
 ' values to disk on a three-second timer, so Start first waits that long for the settings the service reads.
 Imports System.IO
 
@@ -59,7 +59,7 @@ Namespace System.ServiceProcess
                 If Not File.Exists(Path.Combine(Folder, Name & ".exe")) Then Throw New InvalidOperationException("Service " & Name & " was not found.")
                 Dim ID As Integer = ProcessID()
                 If ID > 0 AndAlso Directory.Exists("/proc/" & ID) Then
-                    If Now.Subtract(Process.GetProcessById(ID).StartTime).TotalSeconds < 2 Then Return ServiceControllerStatus.StartPending
+                    If Now.Subtract(Process.GetProcessById(ID).StartTime).TotalSeconds < 3 Then Return ServiceControllerStatus.StartPending
                     Return ServiceControllerStatus.Running
                 End If
                 Return ServiceControllerStatus.Stopped
