@@ -34,9 +34,9 @@ Partial Public Class Form_Main
 
             ' With xHour 7 and xMin 5 this compares the clock against "0705".
             If Format(xNow, "HHmm") = Format(ServerInfo.xHour, "00") & Format(ServerInfo.xMin, "00") Then
-                ' Mid counts from 1, so Monday (DayOfWeek 1) reads the first flag of xWeek and
-                ' Saturday (6) the sixth.
-                If Mid(ServerInfo.xWeek, xNow.DayOfWeek, 1) = "1" Then
+                ' xWeek starts on Sunday, as Form_Setting's day boxes do, so Sunday (DayOfWeek 0)
+                ' reads the first flag and Saturday (6) the seventh.
+                If Mid(ServerInfo.xWeek, xNow.DayOfWeek + 1, 1) = "1" Then
                     ' The modal loop keeps dispatching timer ticks while the backup dialog is
                     ' open, and this check stops them from opening it again.
                     If Form_Backup.Visible = False Then

@@ -2,7 +2,7 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Runs a form's private handler as a click would, and answers every message box and question box
-''' that it opens (a question with Yes), and any MsgBox.
+''' that it opens (a question with Yes), the standby dialog and any MsgBox.
 ''' </summary>
 Module Module_Test
     Private UI As Form
@@ -59,12 +59,17 @@ Module Module_Test
         Return Main
     End Function
 
+    Public Answered As New List(Of String)
+
     Public Sub Click(ByVal Target As Form, ByVal Handler As String)
         Dim Answerer As New Timer With {.Interval = 100}
         AddHandler Answerer.Tick, Sub()
                                       For Each Box As Form In Application.OpenForms.Cast(Of Form).ToArray
                                           If TypeOf Box Is Form_QuetionBox Then CType(Box, Form_QuetionBox).Result = True
-                                          If TypeOf Box Is Form_MessageBox OrElse TypeOf Box Is Form_QuetionBox OrElse Box.GetType.Name = "MessageBoxForm" Then Box.Close()
+                                          If TypeOf Box Is Form_MessageBox OrElse TypeOf Box Is Form_QuetionBox OrElse TypeOf Box Is Form_Keep OrElse Box.GetType.Name = "MessageBoxForm" Then
+                                              Answered.Add(Box.GetType.Name)
+                                              Box.Close()
+                                          End If
                                       Next
                                   End Sub
         Answerer.Start()

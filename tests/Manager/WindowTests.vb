@@ -1,0 +1,79 @@
+Imports System.IO
+Imports System.ServiceProcess
+Imports Xunit
+
+Public Class WindowTests
+    Private ReadOnly Log As String = Path.Combine(Application.StartupPath, "Companion.log")
+
+    <Fact>
+    Public Sub OpensWithTheSavedSettingsAndLaunchesItsCompanions()
+        OnUI(Sub()
+                 File.Delete(Log)
+                 WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "SchoolName", "새빛중학교")
+                 Dim Main As Form_Main = NewMain()
+                 Main.Show()
+                 Application.DoEvents()
+                 Assert.Equal("새빛중학교", Main.Tschool.Text)
+                 Assert.Equal(18, Main.시도.Items.Count)
+                 Assert.Equal("DB Size : 1 MB", Main.Label26.Text)
+                 Assert.Equal("중지됨", Main.Label_Status.Text)
+                 Assert.True(Main.sButton.Enabled)
+                 Dim Limit As Date = Now.AddSeconds(10)
+                 Do Until (File.Exists(Log) AndAlso File.ReadAllText(Log).Contains("T-Talk-Server.exe") AndAlso File.ReadAllText(Log).Contains("Lanlenix-T-Drive-server.exe")) OrElse Now > Limit
+                     Threading.Thread.Sleep(200)
+                 Loop
+                 Assert.Contains("Lanlenix-T-Drive-server.exe", File.ReadAllText(Log))
+                 Assert.Contains("T-Talk-Server.exe", File.ReadAllText(Log))
+                 Main.Hide()
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StandbyShowsItsDialogAndResumesTheServerCheck()
+        OnUI(Sub()
+                 Initialize()
+                 Dim Main As Form_Main = NewMain()
+                 Answered.Clear()
+                 Click(Main, "Button16_Click")
+                 Assert.Contains("Form_Keep", Answered)
+                 Assert.True(Main.Timer2.Enabled)
+                 Main.Dispose()
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheScheduledBackupRunsOnItsDayAndMinuteOnly()
+        OnUI(Sub()
+                 Initialize()
+                 Dim Source As String = Path.Combine(Path.GetTempPath, "schedule-source")
+                 Directory.CreateDirectory(Source)
+                 File.WriteAllText(Path.Combine(Source, "a.txt"), "a")
+                 For Each Today As Boolean In {False, True}
+                     Dim Target As String = Path.Combine(Path.GetTempPath, "schedule-" & Today.ToString)
+                     If Directory.Exists(Target) Then Directory.Delete(Target, True)
+                     Directory.CreateDirectory(Target)
+                     Dim Moment As Date = Now
+                     Dim Week() As Char = "0000000".ToCharArray
+                     Week((Moment.DayOfWeek + If(Today, 0, 1)) Mod 7) = "1"c
+                     With ServerInfo
+                         .xSource = Source
+                         .xBackup = Target
+                         .xUseLast = False
+                         .xUseOver = True
+                         .xUseAuto = True
+                         .xWeek = New String(Week)
+                         .xHour = Moment.Hour
+                         .xMin = Moment.Minute
+                     End With
+                     Dim Main As Form_Main = NewMain()
+                     Click(Main, "Timer3_Tick")
+                     Assert.Equal(Today, File.Exists(Path.Combine(Target, "a.txt")))
+                     Main.Dispose()
+                 Next
+                 ServerInfo.xUseAuto = False
+                 Dim Service As New ServiceController("LanlenixTogetherServer")
+                 Service.Stop()
+                 Service.WaitForStatus(ServiceControllerStatus.Stopped, New TimeSpan(0, 0, 30))
+             End Sub)
+    End Sub
+End Class
