@@ -71,6 +71,9 @@ Public Class ServiceTests
             Main.Label_Status.Text = "연결됨"
             Click(Main, "Button19_Click")
             Assert.Equal("DB연결실패", Main.Label_Status.Text)
+            Main.Label_Status.Text = "연결됨"
+            Click(Main, "Timer2_Tick")
+            Assert.Equal("중지됨", Main.Label_Status.Text)
 
             Click(Main, "Button1_Click")
             Click(Main, "Button6_Click")

@@ -29,6 +29,18 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub ReinstallingLocalDbDownloadsItsInstaller()
+        OnUI(Sub()
+                 Dim Installer As String = Path.Combine(Application.StartupPath, "Server Data", "localdb.msi")
+                 File.Delete(Installer)
+                 Dim Main As Form_Main = NewMain()
+                 Click(Main, "Button3_Click")
+                 Assert.Equal(File.ReadAllBytes(Path.Combine(Application.StartupPath, "..", "web", "downloads.example", "dbdata", "SQLLocalDBx86.msi")), File.ReadAllBytes(Installer))
+                 Main.Dispose()
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub StandbyShowsItsDialogAndResumesTheServerCheck()
         OnUI(Sub()
                  Initialize()
