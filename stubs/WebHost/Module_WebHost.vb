@@ -15,7 +15,9 @@ Module Module_WebHost
         Listener.Start()
         Do
             Dim Client As TcpClient = Listener.AcceptTcpClient
-            Threading.ThreadPool.QueueUserWorkItem(Sub() Serve(Client))
+            Client.ReceiveTimeout = 5000
+            Dim Worker As New Threading.Thread(Sub() Serve(Client)) With {.IsBackground = True}
+            Worker.Start()
         Loop
     End Sub
 
