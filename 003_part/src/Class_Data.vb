@@ -16,7 +16,12 @@ Public Class Class_Data
         Dim Data As New NameValueCollection
         Data.Add("mode", Mode)
         Data.Add("sql", SqlString)
-        Return Text.Encoding.UTF8.GetString(Client.UploadValues(sqlUrl, Data))
+        Try
+            Return Text.Encoding.UTF8.GetString(Client.UploadValues(sqlUrl, Data))
+        Catch ex As WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
+            Throw
+        End Try
     End Function
 
     Public Function Close() As Boolean
