@@ -560,8 +560,7 @@ Public Class Class_Process
 
 #Region "MESSAGE"
     ''' <summary>
-    ''' The payload's first field lists the destinations, separated by vbETX; the frame goes on, with
-    ''' its command, to each of them that is on line.
+    ''' The frame goes on, with its command, to each destination that is on line, but its sender.
     ''' </summary>
     Private Sub Relay(ByVal ProcessInfo As ProcessInfoType, ByVal Destinations() As String)
         Dim Message As String = Command(ProcessInfo) & "1" & Crypt3.EncryptData(Data(ProcessInfo, Crypt3))
@@ -570,6 +569,9 @@ Public Class Class_Process
         Next
     End Sub
 
+    ''' <summary>
+    ''' The payload's first field lists the destinations, separated by vbETX.
+    ''' </summary>
     Private Function Destinations(ByVal ProcessInfo As ProcessInfoType) As String()
         Return Split(Items(ProcessInfo, Crypt3)(0), vbETX)
     End Function
