@@ -59,6 +59,21 @@ Module Module_Test
         Return Main
     End Function
 
+    Public ReadOnly Log As String = IO.Path.Combine(Application.StartupPath, "Companion.log")
+
+    ''' <summary>
+    ''' The companion stand-in's log, once it names every one of Names or ten seconds have passed.
+    ''' </summary>
+    Public Function Launched(ByVal ParamArray Names() As String) As String
+        Dim Limit As Date = Now.AddSeconds(10)
+        Dim Text As String = ""
+        Do
+            If IO.File.Exists(Log) Then Text = IO.File.ReadAllText(Log)
+            If Names.All(Function(Name) Text.Contains(Name)) OrElse Now > Limit Then Return Text
+            Threading.Thread.Sleep(200)
+        Loop
+    End Function
+
     Public Answered As New List(Of String)
 
     Public Sub Click(ByVal Target As Form, ByVal Handler As String)

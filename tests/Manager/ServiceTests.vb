@@ -6,7 +6,6 @@ Imports Xunit
 
 Public Class ServiceTests
     Private Const Run As String = "Software\Microsoft\Windows\CurrentVersion\Run"
-    Private ReadOnly Log As String = Path.Combine(Application.StartupPath, "Companion.log")
     Private ReadOnly Service As New ServiceController("LanlenixTogetherServer")
 
     Private Shared Function Ready() As Form_Main
@@ -24,16 +23,6 @@ Public Class ServiceTests
             .ipTextBox.Text = "127.0.0.1"
         End With
         Return Main
-    End Function
-
-    Private Function Launched(ByVal ParamArray Names() As String) As String
-        Dim Limit As Date = Now.AddSeconds(10)
-        Dim Text As String = ""
-        Do
-            If File.Exists(Log) Then Text = File.ReadAllText(Log)
-            If Names.All(Function(Name) Text.Contains(Name)) OrElse Now > Limit Then Return Text
-            Threading.Thread.Sleep(200)
-        Loop
     End Function
 
     <Fact>

@@ -3,8 +3,6 @@ Imports System.ServiceProcess
 Imports Xunit
 
 Public Class WindowTests
-    Private ReadOnly Log As String = Path.Combine(Application.StartupPath, "Companion.log")
-
     <Fact>
     Public Sub OpensWithTheSavedSettingsAndLaunchesItsCompanions()
         OnUI(Sub()
@@ -18,12 +16,9 @@ Public Class WindowTests
                  Assert.Equal("DB Size : 1 MB", Main.Label26.Text)
                  Assert.Equal("중지됨", Main.Label_Status.Text)
                  Assert.True(Main.sButton.Enabled)
-                 Dim Limit As Date = Now.AddSeconds(10)
-                 Do Until (File.Exists(Log) AndAlso File.ReadAllText(Log).Contains("T-Talk-Server.exe") AndAlso File.ReadAllText(Log).Contains("Lanlenix-T-Drive-server.exe")) OrElse Now > Limit
-                     Threading.Thread.Sleep(200)
-                 Loop
-                 Assert.Contains("Lanlenix-T-Drive-server.exe", File.ReadAllText(Log))
-                 Assert.Contains("T-Talk-Server.exe", File.ReadAllText(Log))
+                 Dim Launches As String = Launched("Lanlenix-T-Drive-server.exe", "T-Talk-Server.exe")
+                 Assert.Contains("Lanlenix-T-Drive-server.exe", Launches)
+                 Assert.Contains("T-Talk-Server.exe", Launches)
                  Main.Hide()
              End Sub)
     End Sub
