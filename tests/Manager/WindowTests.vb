@@ -27,6 +27,7 @@ Public Class WindowTests
     Public Sub ReinstallingLocalDbDownloadsItsInstaller()
         OnUI(Sub()
                  Dim Installer As String = Path.Combine(Application.StartupPath, "Server Data", "localdb.msi")
+                 Directory.CreateDirectory(Path.GetDirectoryName(Installer)) ' as Form_Main_Load does at the start
                  File.Delete(Installer)
                  Dim Main As Form_Main = NewMain()
                  Click(Main, "Button3_Click")
