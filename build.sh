@@ -27,3 +27,6 @@ printf '<values>\n<value name="Install"\ntype="int">1</value>\n<value name="Vers
 touch 'out/server/c:\Program Files\Microsoft SQL Server\120\Tools\Binn\SqlLocalDB.exe'
 [ -f out/server/LanlenixMessenger.mdf ] || head -c 1048576 /dev/zero > out/server/LanlenixMessenger.mdf
 [ -f out/server/LanlenixMessenger_log.ldf ] || head -c 1024 /dev/zero > out/server/LanlenixMessenger_log.ldf
+# A machine without a sound card gets ALSA's null device: Mono's SoundPlayer otherwise spins on a pool
+# thread for good at each message box's sound, and enough of them starve the manager's web requests.
+[ -e /proc/asound/card0 ] || [ -f "$HOME/.asoundrc" ] || printf 'pcm.!default { type null }\n' > "$HOME/.asoundrc"

@@ -77,6 +77,7 @@ Public Class ServiceTests
             Assert.Equal(ServiceControllerStatus.Stopped, Service.Status)
             Assert.Equal("중지됨", Main.Label_Status.Text)
             Assert.ThrowsAny(Of SocketException)(Sub() Call New TcpClient("127.0.0.1", 38000).Close())
+            Main.Dispose() ' eButton restarted Timer2, which would start the server again inside a later test
         End Sub)
     End Sub
 
