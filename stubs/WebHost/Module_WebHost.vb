@@ -55,7 +55,7 @@ Module Module_WebHost
                 Else
                     Status = "404 Not Found"
                 End If
-                Dim Header() As Byte = Encoding.ASCII.GetBytes("HTTP/1.0 " & Status & vbCrLf & "Content-Length: " & Answer.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+                Dim Header() As Byte = Encoding.ASCII.GetBytes("HTTP/1.1 " & Status & vbCrLf & "Content-Length: " & Answer.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
                 Stream.Write(Header, 0, Header.Length)
                 Stream.Write(Answer, 0, Answer.Length)
             End Using
