@@ -14,6 +14,9 @@ Module Module_Test
         If UI Is Nothing Then
             Dim Ready As New Threading.ManualResetEvent(False)
             Dim Pump As New Threading.Thread(Sub()
+                                                  ' Mono's HttpWebRequest resumes through the thread's context: under the windows'
+                                                  ' one it waits for the very thread that waits for it, until the 100 s timeout.
+                                                  WindowsFormsSynchronizationContext.AutoInstall = False
                                                   UI = New Form
                                                   Dim Handle As IntPtr = UI.Handle
                                                   Ready.Set()
