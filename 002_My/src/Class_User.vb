@@ -24,13 +24,8 @@ Public Class Class_User
                 Close()
                 Exit Sub
             End If
-            For i As Integer = 0 To Length - 1
-                If ReceiveBuffer(i) = 127 Then
-                    Dispatch(Encoding.UTF8.GetString(Frame.ToArray))
-                    Frame.Clear()
-                Else
-                    Frame.Add(ReceiveBuffer(i))
-                End If
+            For Each Buffer As String In Frames(ReceiveBuffer, Length, Frame)
+                Dispatch(Buffer)
             Next
             UserSocket.BeginReceive(ReceiveBuffer, 0, ReceiveBuffer.Length, SocketFlags.None, AddressOf ReceiveComplete, Nothing)
         Catch

@@ -19,6 +19,23 @@ Public Module Module_File
         End Try
     End Function
 
+    ''' <summary>
+    ''' The wire format's framing, shared by Class_User and Class_File: adds the received bytes to
+    ''' Frame and answers, as text, each frame that Chr(127) ends.
+    ''' </summary>
+    Public Function Frames(ByVal Received() As Byte, ByVal Length As Integer, ByVal Frame As List(Of Byte)) As List(Of String)
+        Dim Whole As New List(Of String)
+        For i As Integer = 0 To Length - 1
+            If Received(i) = 127 Then
+                Whole.Add(Text.Encoding.UTF8.GetString(Frame.ToArray))
+                Frame.Clear()
+            Else
+                Frame.Add(Received(i))
+            End If
+        Next
+        Return Whole
+    End Function
+
     Public Function StorePath(ByVal Root As String, ByVal Name As String) As String
         Dim FilePath As String = IO.Path.Combine(Root, Name.Replace("\"c, IO.Path.DirectorySeparatorChar))
         If Name = "" OrElse IsInsideFolder(Root, FilePath) Then Return FilePath

@@ -22,13 +22,8 @@ Public Class Class_File
                 FileSocket.Close()
                 Exit Sub
             End If
-            For i As Integer = 0 To Length - 1
-                If ReceiveBuffer(i) = 127 Then
-                    Serve(Encoding.UTF8.GetString(Frame.ToArray))
-                    Frame.Clear()
-                Else
-                    Frame.Add(ReceiveBuffer(i))
-                End If
+            For Each Buffer As String In Frames(ReceiveBuffer, Length, Frame)
+                Serve(Buffer)
             Next
             FileSocket.BeginReceive(ReceiveBuffer, 0, ReceiveBuffer.Length, SocketFlags.None, AddressOf ReceiveComplete, Nothing)
         Catch
