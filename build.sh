@@ -20,12 +20,13 @@ mkdir -p out/web/downloads.example/together out/web/downloads.example/dbdata
 cp out/stubs/Companion.exe out/web/downloads.example/together/UpdateTogetherServer.exe
 for name in NDP452-KB2901954-Web.exe SQLLocalDBx86.msi SQLLocalDBx64.msi; do cp out/stubs/Companion.exe "out/web/downloads.example/dbdata/$name"; done
 # The host's marks: .NET Framework 4.8 in the machine registry, SQL Server LocalDB where the manager
-# looks for it (Mono reads that path as a file name in the working folder), and the database files.
+# looks for it (Mono reads that path as a file name in the working folder), and the database files:
+# the database laid from the server's schema by the SQL Server stand-in, as sqlcmd -i would.
 ndp="/etc/mono/registry/LocalMachine/software/microsoft/net framework setup/ndp/v4/full"
 mkdir -p "$ndp"
 printf '<values>\n<value name="Install"\ntype="int">1</value>\n<value name="Version"\ntype="string">4.8.03761</value>\n</values>\n' > "$ndp/values.xml"
 touch 'out/server/c:\Program Files\Microsoft SQL Server\120\Tools\Binn\SqlLocalDB.exe'
-[ -f out/server/LanlenixMessenger.mdf ] || head -c 1048576 /dev/zero > out/server/LanlenixMessenger.mdf
+[ -f out/server/LanlenixMessenger.mdf ] || mono out/server/SqlClientStandIn.exe out/server/LanlenixMessenger.mdf 002_My/src/Schema.sql
 [ -f out/server/LanlenixMessenger_log.ldf ] || head -c 1024 /dev/zero > out/server/LanlenixMessenger_log.ldf
 # A machine without a sound card gets ALSA's null device: Mono's SoundPlayer otherwise spins on a pool
 # thread for good at each message box's sound, and enough of them starve the manager's web requests.

@@ -9,5 +9,7 @@ pgrep -f "WebHost.exe 8088" >/dev/null || (mono out/stubs/WebHost.exe 8088 out/w
 mkdir -p "$HOME/dravazo" && ln -sfn dravazo "$HOME/dravazo."
 cd out/server
 for tests in Manager.Tests.dll Server.Tests.dll ../recorder/Recorder.Tests.dll; do
-  mono xunit.console.exe "$tests" -parallel none -noshadow
+  mono xunit.console.exe "$tests" -parallel none -noshadow -notrait Clock=Midnight
 done
+# The server's old data cleanup runs at midnight only: those tests run on a clock that starts there.
+faketime 'today 00:00:00' mono xunit.console.exe Server.Tests.dll -parallel none -noshadow -trait Clock=Midnight

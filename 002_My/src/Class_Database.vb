@@ -9,7 +9,7 @@ Public Class Class_Database
     Public Function Connect() As Boolean
         Try
             With ServerInfo
-                DBConnection = New SqlConnection("Data Source = (localdb)\MSSQLLocalDB;Integrated Security=SSPI;AttachDbFileName=" & Application.StartupPath & "\LanlenixMessenger.mdf")
+                DBConnection = New SqlConnection(.ConnectionString)
             End With
             DBConnection.Open()
             DBCommand = DBConnection.CreateCommand
@@ -56,7 +56,6 @@ Public Class Class_Database
             DBCommand.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            MsgBox(ex.ToString)
             Return False
         End Try
     End Function

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Serves the commands that Module_Server's ReceiveThreads dispatch. Each answers with the crypt of
-''' its queue: Answer sends the command and one digit plainly, and the rest encrypted.
+''' its queue: Answer sends the command and one digit plainly, and the rest encrypted. The manager's
+''' commands answer the digit 1, and their result in the encrypted part, where its Class_Database reads it.
 ''' </summary>
 Public Class Class_Process
     Private Function Data(ByVal ProcessInfo As ProcessInfoType, ByVal Crypt As Class_Crypt) As String
@@ -127,15 +128,15 @@ Public Class Class_Process
 
 #Region "MANAGER"
     Public Sub ManagerDatabaseConnect(ByVal ProcessInfo As ProcessInfoType)
-        Answer(ProcessInfo, Crypt4, "MA" & Flag(ProcessInfo.ProcessClass.Database.Connect))
+        Answer(ProcessInfo, Crypt4, "MA1" & Flag(ProcessInfo.ProcessClass.Database.Connect))
     End Sub
 
     Public Sub ManagerDatabaseDisConnect(ByVal ProcessInfo As ProcessInfoType)
-        Answer(ProcessInfo, Crypt4, "MB" & Flag(ProcessInfo.ProcessClass.Database.Disconnect))
+        Answer(ProcessInfo, Crypt4, "MB1" & Flag(ProcessInfo.ProcessClass.Database.Disconnect))
     End Sub
 
     Public Sub ManagerDatabaseClose(ByVal ProcessInfo As ProcessInfoType)
-        Answer(ProcessInfo, Crypt4, "MC" & Flag(ProcessInfo.ProcessClass.Database.Close))
+        Answer(ProcessInfo, Crypt4, "MC1" & Flag(ProcessInfo.ProcessClass.Database.Close))
     End Sub
 
     Public Sub ManagerDatabaseExecute(ByVal ProcessInfo As ProcessInfoType)
@@ -144,7 +145,7 @@ Public Class Class_Process
             Result = ProcessInfo.ProcessClass.Database.Execute(Data(ProcessInfo, Crypt4))
         Catch
         End Try
-        Answer(ProcessInfo, Crypt4, "MD" & Flag(Result))
+        Answer(ProcessInfo, Crypt4, "MD1" & Flag(Result))
     End Sub
 
     ''' <summary>
@@ -159,9 +160,9 @@ Public Class Class_Process
                         Rows.Append(.Read(i) & Chr(4))
                     Next
                 Loop
-                Answer(ProcessInfo, Crypt4, "ME1" & Rows.ToString)
+                Answer(ProcessInfo, Crypt4, "ME11" & Rows.ToString)
             Else
-                Answer(ProcessInfo, Crypt4, "ME0")
+                Answer(ProcessInfo, Crypt4, "ME10")
             End If
         End With
     End Sub
@@ -170,7 +171,7 @@ Public Class Class_Process
     ''' Opens the reader and leaves its rows on the server, for MH, MG and ML to walk.
     ''' </summary>
     Public Sub ManagerDatabaseExecuteReadEx(ByVal ProcessInfo As ProcessInfoType)
-        Answer(ProcessInfo, Crypt4, "MK" & Flag(ProcessInfo.ProcessClass.Database.ExecuteRead(Data(ProcessInfo, Crypt4))))
+        Answer(ProcessInfo, Crypt4, "MK1" & Flag(ProcessInfo.ProcessClass.Database.ExecuteRead(Data(ProcessInfo, Crypt4))))
     End Sub
 
     ''' <summary>
@@ -185,11 +186,11 @@ Public Class Class_Process
                 Loop
             End If
         End With
-        Answer(ProcessInfo, Crypt4, "MM" & Count)
+        Answer(ProcessInfo, Crypt4, "MM1" & Count)
     End Sub
 
     Public Sub ManagerDatabaseExecuteCount(ByVal ProcessInfo As ProcessInfoType)
-        Answer(ProcessInfo, Crypt4, "MF" & ProcessInfo.ProcessClass.Database.ExecuteCount(Data(ProcessInfo, Crypt4)))
+        Answer(ProcessInfo, Crypt4, "MF1" & ProcessInfo.ProcessClass.Database.ExecuteCount(Data(ProcessInfo, Crypt4)))
     End Sub
 
     Public Sub ManagerDatabaseRead(ByVal ProcessInfo As ProcessInfoType)
@@ -210,14 +211,14 @@ Public Class Class_Process
     End Sub
 
     Public Sub ManagerDatabaseReadNext(ByVal ProcessInfo As ProcessInfoType)
-        Answer(ProcessInfo, Crypt4, "MH" & Flag(ProcessInfo.ProcessClass.Database.ReadNext))
+        Answer(ProcessInfo, Crypt4, "MH1" & Flag(ProcessInfo.ProcessClass.Database.ReadNext))
     End Sub
 
     ''' <summary>
     ''' Hands out the next file number.
     ''' </summary>
     Public Sub ManagerDatabaseReadMaxA(ByVal ProcessInfo As ProcessInfoType)
-        Answer(ProcessInfo, Crypt4, "MI" & NextMaxA())
+        Answer(ProcessInfo, Crypt4, "MI1" & NextMaxA())
     End Sub
 
     Private Function NextMaxA() As Integer
@@ -237,7 +238,7 @@ Public Class Class_Process
             If MaxB.ContainsKey(Series) Then Number = MaxB(Series) + 1
             MaxB(Series) = Number
         End SyncLock
-        Answer(ProcessInfo, Crypt4, "MJ" & Number)
+        Answer(ProcessInfo, Crypt4, "MJ1" & Number)
     End Sub
 
     ''' <summary>
@@ -245,7 +246,7 @@ Public Class Class_Process
     ''' </summary>
     Public Sub ManagerLogIn(ByVal ProcessInfo As ProcessInfoType)
         Dim Item() As String = Split(Data(ProcessInfo, Crypt4), vbSTX)
-        Answer(ProcessInfo, Crypt4, "MX" & Flag(Item.Length = 2 AndAlso ServerInfo.ManagerPassword <> "" AndAlso Item(0) = ServerInfo.ManagerID AndAlso Item(1) = ServerInfo.ManagerPassword))
+        Answer(ProcessInfo, Crypt4, "MX1" & Flag(Item.Length = 2 AndAlso ServerInfo.ManagerPassword <> "" AndAlso Item(0) = ServerInfo.ManagerID AndAlso Item(1) = ServerInfo.ManagerPassword))
     End Sub
 #End Region
 
@@ -349,9 +350,9 @@ Public Class Class_Process
     Public Sub ProcessCreatePrivateGroupFriend(ByVal ProcessInfo As ProcessInfoType)
         Dim Item() As String = Items(ProcessInfo, Crypt2)
         Dim Values As New List(Of String) From {ProcessInfo.ProcessClass.UserID, Item(0)}
-        Dim Sql As String = "Declare @G int; Insert Into TB_PrivateGroup (UserID, GroupName) Values (@P0, @P1); Set @G = SCOPE_IDENTITY();"
+        Dim Sql As String = "Insert Into TB_PrivateGroup (UserID, GroupName) Values (@P0, @P1);"
         For Each Member As String In Split(Item(1), vbETX)
-            Sql &= " Insert Into TB_PrivateUser (UserID, GroupID, FriendID) Values (@P0, @G, @P" & Values.Count & ");"
+            Sql &= " Insert Into TB_PrivateUser (UserID, GroupID, FriendID) Values (@P0, (Select Max(GroupID) From TB_PrivateGroup Where UserID = @P0), @P" & Values.Count & ");"
             Values.Add(Member)
         Next
         Reply(ProcessInfo, Crypt2, Execute(Sql, Values.ToArray) > 0)

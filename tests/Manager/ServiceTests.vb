@@ -46,23 +46,30 @@ Public Class ServiceTests
             Click(Main, "sButton_Click")
             Assert.Equal(ServiceControllerStatus.Running, Service.Status)
             Assert.False(Main.sButton.Enabled)
-            Assert.Equal("DB연결실패", Main.Label_Status.Text)
+            Assert.Equal("연결됨", Main.Label_Status.Text)
+            Assert.Equal("투게더서버 / 파일관리서버 실행중 / 티톡서버 실행중", Main.Label19.Text)
 
             Dim Database As New Class_Database
             MessengerServerIP = "127.0.0.1"
             Assert.True(Database.ServerConnect)
-            Assert.False(Database.Connect)
+            Assert.True(Database.Connect)
+            Assert.Equal(1, Database.ExecuteCount("Select Count(GroupID) From TB_CompanyGroup Where ParentGroupID = '99999' and GroupName = '한빛초등학교'"))
+            Assert.True(Database.Execute("Insert Into TB_CompanyGroup (GroupID, GroupName, ParentGroupID, GroupOrder) Values ('88888', '행정실', '00000', 2)"))
+            Assert.True(Database.Execute("Delete From TB_CompanyGroup Where GroupID = '88888'"))
+            Assert.Equal(0, Database.ExecuteCount("Select Count(GroupID) From TB_CompanyGroup Where GroupID = '88888'"))
+            Assert.Equal(3, Database.ExecuteCount("SELECT COUNT(*) cnt FROM information_schema.tables WHERE table_name In ('TB_Notice', 'TB_Note', 'TB_Convert')"))
+            Database.DisConnect()
             Database.ServerDisconnect()
-            Assert.Equal("MX1", Ask(38000, "MX" & "Administrator" & Chr(2) & "비밀1234"))
-            Assert.Equal("MX0", Ask(38000, "MX" & "Administrator" & Chr(2) & "1234"))
-            Assert.Equal("MA0", Ask(38000, "ZZ" & "unknown", "MA"))
+            Assert.Equal("MX11", Ask(38000, "MX" & "Administrator" & Chr(2) & "비밀1234"))
+            Assert.Equal("MX10", Ask(38000, "MX" & "Administrator" & Chr(2) & "1234"))
+            Assert.Equal("MA11", Ask(38000, "ZZ" & "unknown", "MA"))
 
-            Main.Label_Status.Text = "연결됨"
+            Answered.Clear()
             Click(Main, "Button19_Click")
-            Assert.Equal("DB연결실패", Main.Label_Status.Text)
-            Main.Label_Status.Text = "연결됨"
             Click(Main, "Timer2_Tick")
-            Assert.Equal("중지됨", Main.Label_Status.Text)
+            Click(Main, "Button15_Click")
+            Assert.Equal("연결됨", Main.Label_Status.Text)
+            Assert.Equal(2, Answered.Count) ' Button19's two successes, and no failure
 
             Click(Main, "Button1_Click")
             Click(Main, "Button6_Click")
@@ -77,6 +84,9 @@ Public Class ServiceTests
             Assert.Equal(ServiceControllerStatus.Stopped, Service.Status)
             Assert.Equal("중지됨", Main.Label_Status.Text)
             Assert.ThrowsAny(Of SocketException)(Sub() Call New TcpClient("127.0.0.1", 38000).Close())
+            Click(Main, "sButton_Click") ' again, on the same database
+            Assert.Equal("MA11", Ask(38000, "MA"))
+            Click(Main, "eButton_Click")
             Main.Dispose() ' eButton restarted Timer2, which would start the server again inside a later test
         End Sub)
     End Sub

@@ -13,7 +13,7 @@ Public Class WindowTests
                  Application.DoEvents()
                  Assert.Equal("새빛중학교", Main.Tschool.Text)
                  Assert.Equal(18, Main.시도.Items.Count)
-                 Assert.Equal("DB Size : 1 MB", Main.Label26.Text)
+                 Assert.Equal("DB Size : 0 MB", Main.Label26.Text)
                  Assert.Equal("중지됨", Main.Label_Status.Text)
                  Assert.True(Main.sButton.Enabled)
                  Dim Launches As String = Launched("Lanlenix-T-Drive-server.exe", "T-Talk-Server.exe")

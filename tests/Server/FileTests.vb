@@ -4,7 +4,7 @@ Public Class FileTests
     <Fact>
     Public Sub AFileIsUploadedListedDownloadedWholeAndDeleted()
         StartServer()
-        Dim Client As New Class_Client(TestPort)
+        Dim Client As Class_Client = Class_Client.OnLine("file-a")
         Dim Content(PieceSize + 10) As Byte
         Call New Random(3).NextBytes(Content)
         Assert.Equal("TD1", Client.Ask("TD", "자료"))
@@ -19,13 +19,15 @@ Public Class FileTests
             Back.AddRange(Convert.FromBase64String(Mid(Piece, 4)))
         Loop
         Assert.Equal(Content, Back.ToArray)
+        Dim Number As String = Mid(Client.Ask("TE", "자료\보고서.bin"), 4)
+        Assert.True(Val(Number) > 10000, Number)
+        Assert.Contains(Number & Chr(2) & "자료\보고서.bin" & Chr(2) & Content.Length & Chr(2), Client.Ask("XA"))
 
         Assert.Equal("TC1", Client.Ask("TC", "자료\보고서.bin"))
         Assert.Equal("WA1", Client.Ask("WA", "자료"))
         Assert.Equal("TC0", Client.Ask("TC", "자료\보고서.bin"))
         Assert.Equal("TA0", Client.Ask("TA", "..\밖.bin" & Chr(2) & "0" & Chr(2) & "AAAA"))
         Assert.Equal("TE0", Client.Ask("TE", "..\밖.bin"))
-        Assert.Equal("XA0", Client.Ask("XA"))
         Client.Close()
     End Sub
 End Class

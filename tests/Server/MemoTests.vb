@@ -9,9 +9,43 @@ Public Class MemoTests
         Dim Fields As String = String.Join(Chr(2), {"M1", "memo-a", "", "font", "안녕하세요", "", "제목", "memo-b", "L"})
         Assert.Equal("AS1", Sender.Ask("AS", Fields))
         Assert.Equal("AS1" & String.Join(Chr(2), {"M1", "memo-a", "memo-b", "font", "안녕하세요", "", "제목", "memo-b", "L"}), Recipient.Receive)
-        For Each Command As String In {"AU", "AW", "VA", "AX", "IA", "AY", "BA", "BB", "HA", "BC", "HB", "BO"}
-            Assert.Equal(Command & "0", Sender.Ask(Command, "M1" & Chr(2) & "M2" & Chr(2) & "memo-b"))
-        Next
+        Sender.Close()
+        Recipient.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AMemoToAUserOffLineIsReadAfterLogin()
+        StartServer()
+        AddUser("memo-off", "1")
+        Dim MemoID As String = "M" & Now.Ticks
+        Dim Sender As Class_Client = Class_Client.OnLine("memo-c")
+        Assert.Equal("AS1", Sender.Ask("AS", String.Join(Chr(2), {MemoID, "memo-c", "", "font", "내용", "", "제목", "memo-off", "L"})))
+        Dim Recipient As New Class_Client(TestPort)
+        Assert.StartsWith("AB1", Recipient.Ask("AB", "memo-off" & Chr(2) & "1" & Chr(2) & "127.0.0.1"))
+        Assert.StartsWith("BA1" & MemoID & Chr(2) & "memo-c" & Chr(2) & "제목" & Chr(2) & "0" & Chr(2), Recipient.Ask("BA"))
+        Assert.Equal("AW1", Recipient.Ask("AW", MemoID))
+        Assert.Equal("AW1" & MemoID & Chr(2) & "memo-off", Sender.Receive)
+        Assert.StartsWith("BA1" & MemoID & Chr(2) & "memo-c" & Chr(2) & "제목" & Chr(2) & "1" & Chr(2), Recipient.Ask("BA"))
+        Assert.StartsWith("BB1" & MemoID & Chr(2) & "memo-off" & Chr(2) & "제목" & Chr(2), Sender.Ask("BB"))
+        Sender.Close()
+        Recipient.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AReservedMemoIsDeliveredWhenItsTimeComesAndNotBefore()
+        StartServer()
+        Run("Delete From FileC Where F3 = @P0", "reserve-a")
+        Dim Sender As Class_Client = Class_Client.OnLine("reserve-a")
+        Dim Recipient As Class_Client = Class_Client.OnLine("reserve-b")
+        Dim Fields() As String = {"R1", "reserve-a", "", "font", "예약", "", "제목", "reserve-b", "L"}
+        Assert.Equal("AU1", Sender.Ask("AU", String.Join(Chr(2), Fields) & Chr(2) & Format(Now.AddMinutes(-1), "yyyyMMddHHmmss")))
+        Assert.Equal("AU1", Sender.Ask("AU", String.Join(Chr(2), Fields).Replace("R1", "R2") & Chr(2) & Format(Now.AddDays(1), "yyyyMMddHHmmss")))
+        GetType(Module_Server).GetMethod("DatabaseProcess", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Nothing, Nothing})
+        Fields(2) = "reserve-b"
+        Assert.Equal("AS1" & String.Join(Chr(2), Fields), Recipient.Receive)
+        Dim Left As String = Sender.Ask("HA")
+        Assert.Contains(Chr(2) & "R2" & Chr(2), Left)
+        Assert.DoesNotContain(Chr(2) & "R1" & Chr(2), Left)
         Sender.Close()
         Recipient.Close()
     End Sub

@@ -33,12 +33,17 @@ Public Class MessageTests
     End Sub
 
     <Fact>
-    Public Sub SavedDialogsFailWithoutTheDatabase()
+    Public Sub ADialogIsSavedListedAndDeleted()
         StartServer()
+        Run("Delete From TB_Dialog Where UserID = @P0", "dialog-a")
         Dim Client As Class_Client = Class_Client.OnLine("dialog-a")
-        For Each Command As String In {"DA", "DB", "DC"}
-            Assert.Equal(Command & "0", Client.Ask(Command, "1" & Chr(2) & "대화"))
-        Next
+        Assert.Equal("DA1", Client.Ask("DA", "회의" & Chr(2) & "대화 내용"))
+        Dim Listed As String = Client.Ask("DB")
+        Assert.Matches("^DB1\d+" & Chr(2) & "회의" & Chr(2) & "\d{14}$", Listed)
+        Dim ID As String = Mid(Listed, 4, InStr(Listed, Chr(2)) - 4)
+        Assert.Equal("DC0", Class_Client.OnLine("dialog-b").Ask("DC", ID))
+        Assert.Equal("DC1", Client.Ask("DC", ID))
+        Assert.Equal("DB1", Client.Ask("DB"))
         Client.Close()
     End Sub
 End Class

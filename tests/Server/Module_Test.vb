@@ -16,4 +16,24 @@ Module Module_Test
         StartService()
         Started = True
     End Sub
+
+    ''' <summary>
+    ''' Runs SQL on the server's database, with Values as @P0, @P1, ...
+    ''' </summary>
+    Public Sub Run(ByVal Sql As String, ByVal ParamArray Values() As String)
+        Dim Database As New Class_Database
+        Database.Connect()
+        For i As Integer = 0 To Values.Length - 1
+            Database.DBCommand.Parameters.AddWithValue("@P" & i, Values(i))
+        Next
+        Database.Execute(Sql)
+        Database.Disconnect()
+    End Sub
+
+    ''' <summary>
+    ''' A user as the user manager writes one to TB_User, with the ID for a name.
+    ''' </summary>
+    Public Sub AddUser(ByVal UserID As String, ByVal Password As String)
+        Run("Delete From TB_User Where UserID = @P0; Insert Into TB_User (UserID, Password, UserName, State, LoginFlag) Values (@P0, @P1, @P0, '0', '0')", UserID, Password)
+    End Sub
 End Module

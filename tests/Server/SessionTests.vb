@@ -2,13 +2,39 @@ Imports Xunit
 
 Public Class SessionTests
     <Fact>
-    Public Sub EachCommandAnswersAndTheDatabaseOnesFailWithoutTheDatabase()
+    Public Sub ALoginRefusesAWrongPasswordAndPutsTheUserOnLine()
         StartServer()
+        AddUser("login-a", "암호1")
         Dim Client As New Class_Client(TestPort)
-        Assert.Equal("AA1", Client.Ask("AA"))
-        For Each Command As String In {"AB", "AD", "AE", "AG", "AI", "QI", "AJ", "AK", "AN", "AO", "AP", "OA", "AT", "CC", "CA"}
-            Assert.Equal(Command & "0", Client.Ask(Command, "kim" & Chr(2) & "1234" & Chr(2) & "3"))
-        Next
+        Assert.Equal("AB0", Client.Ask("AB", "login-a" & Chr(2) & "틀린암호" & Chr(2) & "127.0.0.1"))
+        Assert.False(UserClassList.ContainsKey("login-a"))
+        Assert.StartsWith("AB1login-a" & Chr(2) & "login-a" & Chr(2) & Chr(2) & "0" & Chr(2), Client.Ask("AB", "login-a" & Chr(2) & "암호1" & Chr(2) & "127.0.0.1"))
+        Assert.True(UserClassList.ContainsKey("login-a"))
+        Client.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ANewNickNameIsToldAndListed()
+        StartServer()
+        AddUser("nick-a", "1")
+        Dim Client As Class_Client = Class_Client.OnLine("nick-a")
+        Assert.Equal("AD1nick-a" & Chr(2) & "별명", Client.Ask("AD", "별명"))
+        Assert.Contains("nick-a" & Chr(2) & "0" & Chr(2) & "별명", Client.Ask("AG"))
+        Assert.Equal("CC0", Client.Ask("CC", "틀린암호" & Chr(2) & "2"))
+        Assert.Equal("CC1", Client.Ask("CC", "1" & Chr(2) & "2"))
+        Client.Close()
+    End Sub
+
+    <Fact>
+    Public Sub APrivateGroupIsCreatedWithItsFriends()
+        StartServer()
+        Run("Delete From TB_PrivateUser Where UserID = @P0; Delete From TB_PrivateGroup Where UserID = @P0", "group-a")
+        Dim Client As Class_Client = Class_Client.OnLine("group-a")
+        Assert.Equal("AI1", Client.Ask("AI", "빈 그룹"))
+        Assert.Equal("OA1", Client.Ask("OA", "친구들" & Chr(2) & "friend-1" & Chr(3) & "friend-2"))
+        Assert.Equal("MA11", Client.Ask("MA"))
+        Dim Listed As String = Client.Ask("ME", "Select G.GroupName, U.FriendID From TB_PrivateGroup G Join TB_PrivateUser U On U.GroupID = G.GroupID Where G.UserID = 'group-a' Order By U.FriendID")
+        Assert.Equal("ME11002친구들" & Chr(4) & "friend-1" & Chr(4) & "친구들" & Chr(4) & "friend-2" & Chr(4), Listed)
         Client.Close()
     End Sub
 
