@@ -11,16 +11,19 @@ Public Class Class_Extend
 
     Public Sub New(ByVal ClientSocket As Socket)
         MyBase.New(ClientSocket)
-        Key = ClientSocket.RemoteEndPoint.ToString
         SyncLock ExtendClassList
-            ExtendClassList(Key) = Me
+            Try
+                Key = ClientSocket.RemoteEndPoint.ToString
+                ExtendClassList(Key) = Me
+            Catch ' the connection ended before it was listed: Close runs, or ran, without Key
+            End Try
         End SyncLock
     End Sub
 
     Public Overrides Sub Close()
         MyBase.Close()
         SyncLock ExtendClassList
-            ExtendClassList.Remove(Key)
+            If Key IsNot Nothing Then ExtendClassList.Remove(Key)
         End SyncLock
     End Sub
 End Class

@@ -506,14 +506,15 @@ Public Class Class_Process
     End Function
 
     ''' <summary>
-    ''' Memo, file name and size: the attachment's pieces follow with BI.
+    ''' Memo, file name and size: the attachment's pieces follow with BI; an empty one is whole at once.
     ''' </summary>
     Public Sub ProcessMemoFileInfo(ByVal ProcessInfo As ProcessInfoType)
         Dim Item() As String = Items(ProcessInfo, Crypt4)
         Dim FilePath As String = MemoFile(Item(0), Item(1))
         Try
+            Dim Memo As New Class_Memo(FilePath, CLng(Val(Item(2))))
             SyncLock MemoClassList
-                MemoClassList(Item(0)) = New Class_Memo(FilePath, CLng(Val(Item(2))))
+                If Not Memo.Write(New Byte() {}) Then MemoClassList(Item(0)) = Memo
             End SyncLock
             Reply(ProcessInfo, Crypt4, True)
         Catch

@@ -70,7 +70,9 @@ Public Module Module_File
                 Case "TB"
                     Return "1" & ReadPiece(FilePath, CLng(Val(Item(1))))
                 Case "TC"
-                    If IO.Directory.Exists(FilePath) Then
+                    If Not IsInsideFolder(Root, FilePath) Then
+                        Return "0"
+                    ElseIf IO.Directory.Exists(FilePath) Then
                         IO.Directory.Delete(FilePath, True)
                     ElseIf IO.File.Exists(FilePath) Then
                         IO.File.Delete(FilePath)

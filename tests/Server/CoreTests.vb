@@ -16,4 +16,17 @@ Public Class CoreTests
         Assert.Equal("MD10", Client.Ask("MD", "Insert Into NoSuchTable Values (1)"))
         Assert.Equal("MA11", Extend.Ask("MA"))
     End Sub
+
+    <Fact>
+    Public Sub ClientsThatCloseAtOnceLeaveBothPortsServing()
+        StartServer()
+        For i As Integer = 1 To 300
+            Dim Quick As New Net.Sockets.TcpClient("127.0.0.1", TestPort + 1)
+            Quick.LingerState = New Net.Sockets.LingerOption(True, 0)
+            Quick.Close()
+        Next
+        Threading.Thread.Sleep(500)
+        Assert.Equal("MA11", New Class_Client(TestPort + 1).Ask("MA"))
+        Assert.Equal("MA11", New Class_Client(TestPort).Ask("MA"))
+    End Sub
 End Class

@@ -23,6 +23,10 @@ Public Class FileTests
         Assert.True(Val(Number) > 10000, Number)
         Assert.Contains(Number & Chr(2) & "자료\보고서.bin" & Chr(2) & Content.Length & Chr(2), Client.Ask("XA"))
 
+        For Each Store As String In {"", ".", "자료\.."}
+            Assert.Equal("TC0", Client.Ask("TC", Store))
+        Next
+        Assert.True(IO.File.Exists(IO.Path.Combine(ServerInfo.FileStorageFolder, "자료", "보고서.bin")))
         Assert.Equal("TC1", Client.Ask("TC", "자료\보고서.bin"))
         Assert.Equal("WA1", Client.Ask("WA", "자료"))
         Assert.Equal("TC0", Client.Ask("TC", "자료\보고서.bin"))

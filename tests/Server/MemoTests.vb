@@ -51,7 +51,7 @@ Public Class MemoTests
     End Sub
 
     <Fact>
-    Public Sub AnAttachmentComesBackWholeAndNamesOutsideItsFolderAreRefused()
+    Public Sub AnAttachmentComesBackWholeEvenEmptyAndNamesOutsideItsFolderAreRefused()
         StartServer()
         Dim Client As New Class_Client(TestPort)
         Dim Content(PieceSize + 1000) As Byte
@@ -72,6 +72,13 @@ Public Class MemoTests
             Back.AddRange(Convert.FromBase64String(Mid(Piece, 4)))
         Loop
         Assert.Equal(Content, Back.ToArray)
+
+        Assert.Equal("BH1", Client.Ask("BH", "M8" & Chr(2) & "빈.txt" & Chr(2) & "0"))
+        Assert.False(MemoClassList.ContainsKey("M8"))
+        Using Unshared As New IO.FileStream(IO.Path.Combine(ServerInfo.FileStorageFolder, "M8", "빈.txt"), IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.None)
+        End Using
+        Assert.Equal("BJ10", Client.Ask("BJ", "M8" & Chr(2) & "빈.txt"))
+        Assert.Equal("BK1", Client.Ask("BK", "M8" & Chr(2) & "빈.txt" & Chr(2) & "0"))
 
         Assert.Equal("BH0", Client.Ask("BH", "M7" & Chr(2) & "../../escape.bin" & Chr(2) & "4"))
         Assert.Equal("BH0", Client.Ask("BH", ".." & Chr(2) & "escape.bin" & Chr(2) & "4"))
