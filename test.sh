@@ -1,11 +1,13 @@
 #!/usr/bin/env bash
-# Builds everything and runs the tests of the three programs (under X: set DISPLAY).
+# Builds everything and runs the tests of the three programs (under X: set DISPLAY). The tests run in a network
+# namespace of their own, where the host's address, on which the manager's file listener opens, is 127.0.0.1.
 set -e
 cd "$(dirname "$0")"
-bash build.sh
+if [ -z "$TEST_NAMESPACE" ]; then bash build.sh; TEST_NAMESPACE=1 exec unshare -n bash "$0"; fi
+ip link set lo up
 export MONO_IOMAP=all http_proxy=http://127.0.0.1:8088
 pkill -f "mono-service.exe.*LanlenixTogetherServer" || true
-pgrep -f "WebHost.exe 8088" >/dev/null || (mono out/stubs/WebHost.exe 8088 out/web &)
+(mono out/stubs/WebHost.exe 8088 out/web &)
 mkdir -p "$HOME/dravazo" && ln -sfn dravazo "$HOME/dravazo."
 cd out/server
 for tests in Manager.Tests.dll Server.Tests.dll ../recorder/Recorder.Tests.dll; do

@@ -49,8 +49,17 @@ Public Class Form_Down
     End Sub
 
     Private Sub FormDown_shown(sender As Object, e As EventArgs) Handles MyBase.Shown
-        서버업데이트()
-
+        Select Case DownName
+            Case "닷넷"
+                Form_Main.닷넷프레임설치()
+            Case "로컬디비"
+                Form_Main.로컬디비설치()
+            Case "디비"
+                Form_Main.데이타설치()
+            Case Else
+                서버업데이트()
+        End Select
+        Me.BeginInvoke(New MethodInvoker(AddressOf Close))
     End Sub
 
     Private Function FileDownload(ByVal URL As String, ByVal FileName As String) As Boolean

@@ -121,7 +121,7 @@ Partial Public Class Form_Main
 
     End Function
 
-    Private Sub 닷넷프레임설치()
+    Friend Sub 닷넷프레임설치()
         DownUrl = "http://downloads.example/dbdata/NDP452-KB2901954-Web.exe"
         DownloaderLabel1.Text = "투게더 설치를 위해 Microsoft.NET Framework 4.5.2 버전을 다운로드하고 있습니다.  "
         Try
@@ -144,7 +144,7 @@ Partial Public Class Form_Main
             Application.Exit()
         End Try
     End Sub
-    Private Sub 로컬디비설치()
+    Friend Sub 로컬디비설치()
         Check_OS_Bit()
         '// Check_OS : Module_Main 에서 Public 선언 .. OS 가 32 또는 64비트 여부 확인용
 
@@ -179,7 +179,7 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub 데이타설치()
+    Friend Sub 데이타설치()
     End Sub
 
     Private Function FileDownload(ByVal URL As String, ByVal FileName As String) As Boolean

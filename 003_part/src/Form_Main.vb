@@ -137,6 +137,7 @@ Partial Public Class Form_Main
         Dim s As String = System.Windows.Forms.Application.StartupPath  '시스템 경로 추가
         Label27.Text = "학교서버/티톡실행경로: " & s
         Label28.Text = "파일관리저장경로: " & s & "\파일관리서버자료실"
+        StartA()
 
 
     End Sub

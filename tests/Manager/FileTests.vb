@@ -2,15 +2,11 @@ Imports Xunit
 
 Public Class FileTests
     <Fact>
-    Public Sub TheFileListenerServesTheFileStoreFolder()
+    Public Sub TheManagerStartsItsFileListenerOnTheFileStoreFolder()
         OnUI(Sub()
-                 Initialize()
-                 Dim Main As Form_Main = My.MyProject.Forms.Form_Main
-                 Main.Timer1.Stop()
-                 Main.Timer2.Stop()
-                 Main.Timer3.Stop()
-                 Main.ipTextBox.Text = "127.0.0.1"
-                 StartA()
+                 StopA()
+                 Dim Main As Form_Main = NewMain()
+                 Main.Show()
                  Try
                      Dim Port As Integer = ServerInfo.xPort
                      Dim Content As String = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes("학교 자료"))
@@ -24,6 +20,7 @@ Public Class FileTests
                      Assert.Equal("TB0", Ask(Port, "TB..\LanlenixTogetherManager.exe" & Chr(2) & "0"))
                  Finally
                      StopA()
+                     Main.Hide()
                  End Try
              End Sub)
     End Sub

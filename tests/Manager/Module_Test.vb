@@ -52,10 +52,12 @@ Module Module_Test
     End Function
 
     ''' <summary>
-    ''' A main window whose timers stay still, so that no tick of one test runs into another.
+    ''' A new main window, the default instance as the program's own, whose timers stay still, so that
+    ''' no tick of one test runs into another.
     ''' </summary>
     Public Function NewMain() As Form_Main
-        Dim Main As New Form_Main
+        My.MyProject.Forms.Form_Main = Nothing
+        Dim Main As Form_Main = My.MyProject.Forms.Form_Main
         Main.Timer1.Stop()
         Main.Timer2.Stop()
         Main.Timer3.Stop()
@@ -63,15 +65,17 @@ Module Module_Test
     End Function
 
     Public ReadOnly Log As String = IO.Path.Combine(Application.StartupPath, "Companion.log")
+    Public ReadOnly InstallerLog As String = IO.Path.Combine(Application.StartupPath, "Server Data", "Companion.log")
 
     ''' <summary>
-    ''' The companion stand-in's log, once it names every one of Names or ten seconds have passed.
+    ''' The companion stand-in's logs (the installers log in Server Data, where they are fetched to), once
+    ''' they name every one of Names or ten seconds have passed.
     ''' </summary>
     Public Function Launched(ByVal ParamArray Names() As String) As String
         Dim Limit As Date = Now.AddSeconds(10)
         Dim Text As String = ""
         Do
-            If IO.File.Exists(Log) Then Text = IO.File.ReadAllText(Log)
+            Text = String.Concat(From Written In {Log, InstallerLog} Where IO.File.Exists(Written) Select IO.File.ReadAllText(Written))
             If Names.All(Function(Name) Text.Contains(Name)) OrElse Now > Limit Then Return Text
             Threading.Thread.Sleep(200)
         Loop

@@ -37,6 +37,25 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub TheDownloadButtonsFetchAndStartTheirInstallers()
+        OnUI(Sub()
+                 Dim Folder As String = Path.Combine(Application.StartupPath, "Server Data")
+                 Directory.CreateDirectory(Folder)
+                 For Each Installer As String In {"localdb.msi", "NDP452-KB2901954-Web.exe", InstallerLog, Log}
+                     File.Delete(Path.Combine(Folder, Installer))
+                 Next
+                 Dim Main As Form_Main = NewMain()
+                 Click(Main, "Button4_Click")
+                 Click(Main, "Button7_Click_1")
+                 Dim Launches As String = Launched("localdb.msi", "NDP452-KB2901954-Web.exe")
+                 Assert.Contains("localdb.msi", Launches)
+                 Assert.Contains("NDP452-KB2901954-Web.exe", Launches)
+                 Assert.DoesNotContain("UpdateTogetherServer.exe", Launches)
+                 Main.Dispose()
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub StandbyShowsItsDialogAndResumesTheServerCheck()
         OnUI(Sub()
                  Initialize()
