@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Records an area of the screen into an mp4. ffmpeg does the encoding: x11grab here, gdigrab on
 ''' Windows; Stop asks it to finish the file, and its exit raises xStop, or xError when it ended on
-''' its own.
+''' its own. When the program ends, a recording still running is stopped and its file finished.
 ''' </summary>
 Public Class Class_Record
     Public Event xStart()
@@ -10,6 +10,13 @@ Public Class Class_Record
 
     Private WithEvents Encoder As Process
     Private Stopping As Boolean
+
+    Public Sub New()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
+                                                            [Stop]()
+                                                            If Stopping Then Encoder.WaitForExit(10000)
+                                                        End Sub
+    End Sub
 
     Public Function CaptureMonitor(ByVal Monitor As Screen) As Bitmap
         Dim Image As New Bitmap(Monitor.Bounds.Width, Monitor.Bounds.Height)

@@ -56,6 +56,10 @@ Partial Public Class Form_Start
         Form_area.Top = xArea.Top - 3
         Form_area.Width = xArea.Width + 6
         Form_area.Height = xArea.Height + 6
+        ' Only the 3 px outline is the window's own: the area inside shows the screen, and so is recorded.
+        Dim Outline As New Region(New Rectangle(0, 0, Form_area.Width, Form_area.Height))
+        Outline.Exclude(New Rectangle(3, 3, xArea.Width, xArea.Height))
+        Form_area.Region = Outline
         Form_area.Show()
         Dim Str As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\dravazo." & "\" & Format(Now, "yyyyMMddHHmmss") & ".mp4"
         Label1.Text = Str

@@ -26,6 +26,8 @@ Public Class RecordTests
                                   Run(Selection, "Picture_01_MouseUp", Selection.Picture_01, New MouseEventArgs(MouseButtons.Left, 1, 111, 70, 0))
                               End Sub
         Drag.Start()
+        Dim Below As New Form With {.BackColor = Color.Red, .FormBorderStyle = FormBorderStyle.None, .StartPosition = FormStartPosition.Manual, .Location = Point.Empty, .Size = New Size(200, 120)}
+        Below.Show()
         Start.Show()
         Assert.Equal(New Rectangle(11, 21, 104, 56), Start.xArea)
         Assert.Contains("[녹화중]", Start.Label_01.Text)
@@ -40,10 +42,34 @@ Public Class RecordTests
         Assert.Contains("width=104", Report)
         Assert.Contains("height=56", Report)
         Assert.True(Val(Mid(Report, InStr(Report, "duration=") + 9)) >= 1, Report)
+        Dim Frame As New IO.MemoryStream
+        Process.Start(New ProcessStartInfo("ffmpeg", "-v error -ss 1 -i """ & Start.Label1.Text.Replace("\", "/") & """ -frames:v 1 -f rawvideo -pix_fmt rgb24 -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.BaseStream.CopyTo(Frame)
+        Dim Middle As Integer = (28 * 104 + 52) * 3 ' the red window below shows through the outline
+        Assert.True(Frame.ToArray(Middle) > 200 AndAlso Frame.ToArray(Middle + 1) < 60 AndAlso Frame.ToArray(Middle + 2) < 60, String.Join(",", Frame.ToArray.Skip(Middle).Take(3)))
+        Below.Close()
 
         Start.xRec.Start("/proc/unwritable/clip.mp4", Start.xArea)
         Assert.Equal("녹화 도구 - [녹화오류]", Start.Label_01.Text)
         Start.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheRecorderWhileItRecordsEndsTheEncoderAndFinishesTheFile()
+        Dim Recorder As Process = Process.Start(New ProcessStartInfo("mono", "RecordTool.exe") With {.WorkingDirectory = IO.Path.GetDirectoryName(GetType(Form_Start).Assembly.Location), .UseShellExecute = False})
+        Dim Limit As Date = Now.AddSeconds(30)
+        Do Until Process.GetProcessesByName("ffmpeg").Any(Function(Encoder) Encoder.StartTime > Recorder.StartTime) OrElse Now > Limit
+            Threading.Thread.Sleep(1000)
+            Process.Start("xdotool", "mousemove 30 60 mousedown 1 mousemove 200 150 mouseup 1").WaitForExit()
+        Loop
+        Threading.Thread.Sleep(2000)
+        Dim Close As New Point((Screen.PrimaryScreen.Bounds.Width - 280) \ 2 + 262, (Screen.PrimaryScreen.Bounds.Height - 105) \ 2 + 16)
+        Process.Start("xdotool", "mousemove " & Close.X & " " & Close.Y & " click 1").WaitForExit() ' the close button of the centred window
+        Assert.True(Recorder.WaitForExit(15000))
+        Assert.Empty(Process.GetProcessesByName("ffmpeg"))
+        Dim Clip As String = New IO.DirectoryInfo(My.Computer.FileSystem.SpecialDirectories.MyDocuments & "/dravazo").GetFiles("*.mp4").OrderBy(Function(File) File.LastWriteTime).Last.FullName
+        Dim Probe As New ProcessStartInfo("ffprobe", "-v error -show_entries format=duration -of default=nw=1 """ & Clip & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim Report As String = Process.Start(Probe).StandardOutput.ReadToEnd
+        Assert.True(Val(Mid(Report, InStr(Report, "duration=") + 9)) >= 1, Report)
     End Sub
 
     <Fact>
