@@ -81,7 +81,8 @@ Public Class Class_Process
     End Function
 
     ''' <summary>
-    ''' Reads the rows, fields separated by vbSTX and rows by vbETX; Nothing when the database fails.
+    ''' Reads the rows, fields separated by vbSTX and rows by vbEOT, which no stored field holds (memo
+    ''' file names and recipients hold vbETX); Nothing when the database fails.
     ''' </summary>
     Private Function Rows(ByVal Sql As String, ByVal ParamArray Values() As String) As String
         Dim SqlCommand As Class_Database = Prepare(Sql, Values)
@@ -96,7 +97,7 @@ Public Class Class_Process
                 Next
                 Result.Add(String.Join(vbSTX, Row))
             Loop
-            Return String.Join(vbETX, Result)
+            Return String.Join(vbEOT, Result)
         Catch
             Return Nothing
         Finally
@@ -313,9 +314,16 @@ Public Class Class_Process
 #End Region
 
 #Region "PRIVATE GROUP"
+    ''' <summary>
+    ''' Answers the new group's GroupID.
+    ''' </summary>
     Public Sub ProcessCreatePrivateGroup(ByVal ProcessInfo As ProcessInfoType)
-        Reply(ProcessInfo, Crypt2, Execute("Insert Into TB_PrivateGroup (UserID, GroupName) Values (@P0, @P1)", ProcessInfo.ProcessClass.UserID, Items(ProcessInfo, Crypt2)(0)) > 0)
+        Reply(ProcessInfo, Crypt2, Execute("Insert Into TB_PrivateGroup (UserID, GroupName) Values (@P0, @P1)", ProcessInfo.ProcessClass.UserID, Items(ProcessInfo, Crypt2)(0)) > 0, NewGroupID(ProcessInfo))
     End Sub
+
+    Private Function NewGroupID(ByVal ProcessInfo As ProcessInfoType) As String
+        Return Rows("Select Max(GroupID) From TB_PrivateGroup Where UserID = @P0", ProcessInfo.ProcessClass.UserID)
+    End Function
 
     Public Sub ProcessRenamePrivateGroup(ByVal ProcessInfo As ProcessInfoType)
         Dim Item() As String = Items(ProcessInfo, Crypt2)
@@ -345,7 +353,7 @@ Public Class Class_Process
     End Sub
 
     ''' <summary>
-    ''' A group's name, then its friends separated by vbETX.
+    ''' A group's name, then its friends separated by vbETX; answers the new group's GroupID.
     ''' </summary>
     Public Sub ProcessCreatePrivateGroupFriend(ByVal ProcessInfo As ProcessInfoType)
         Dim Item() As String = Items(ProcessInfo, Crypt2)
@@ -355,7 +363,7 @@ Public Class Class_Process
             Sql &= " Insert Into TB_PrivateUser (UserID, GroupID, FriendID) Values (@P0, (Select Max(GroupID) From TB_PrivateGroup Where UserID = @P0), @P" & Values.Count & ");"
             Values.Add(Member)
         Next
-        Reply(ProcessInfo, Crypt2, Execute(Sql, Values.ToArray) > 0)
+        Reply(ProcessInfo, Crypt2, Execute(Sql, Values.ToArray) > 0, NewGroupID(ProcessInfo))
     End Sub
 #End Region
 
@@ -366,11 +374,11 @@ Public Class Class_Process
     End Sub
 
     ''' <summary>
-    ''' Stores the picture (Base64) as FileStorageFolder\Profile\ID.jpg and answers it.
+    ''' Stores the picture (Base64) as Profile\ID.jpg in the program's folder, where MemoDel does not clean, and answers it.
     ''' </summary>
     Public Sub ProcessProfileImage(ByVal ProcessInfo As ProcessInfoType)
         Dim Picture As String = Items(ProcessInfo, Crypt2)(0)
-        Dim FilePath As String = IO.Path.Combine(ServerInfo.FileStorageFolder, "Profile", ProcessInfo.ProcessClass.UserID & ".jpg")
+        Dim FilePath As String = IO.Path.Combine(My.Application.Info.DirectoryPath, "Profile", ProcessInfo.ProcessClass.UserID & ".jpg")
         Try
             IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(FilePath))
             IO.File.WriteAllBytes(FilePath, Convert.FromBase64String(Picture))
@@ -416,7 +424,7 @@ Public Class Class_Process
     Public Sub ProcessMemoAllCheck(ByVal ProcessInfo As ProcessInfoType)
         Dim Unread As String = Rows("Select MemoID From TB_GetMemoBox Where DestinationID = @P0 And ReadFlag = '0'", ProcessInfo.ProcessClass.UserID)
         If Unread IsNot Nothing Then
-            For Each MemoID As String In Split(Unread, vbETX)
+            For Each MemoID As String In Split(Unread, vbEOT)
                 ReadMemo(ProcessInfo.ProcessClass.UserID, MemoID)
             Next
         End If
@@ -442,7 +450,7 @@ Public Class Class_Process
     End Sub
 
     ''' <summary>
-    ''' A received memo, the new memo's ID and its recipients.
+    ''' A received memo, the new memo's ID and its recipients. The new memo gets its own copy of the attachments.
     ''' </summary>
     Public Sub ProcessMemoRelay(ByVal ProcessInfo As ProcessInfoType)
         Dim Item() As String = Items(ProcessInfo, Crypt2)
@@ -452,6 +460,12 @@ Public Class Class_Process
             Exit Sub
         End If
         Dim Field() As String = Split(Memo, vbSTX)
+        Dim Folder As String = IO.Path.Combine(ServerInfo.FileStorageFolder, Item(0))
+        Dim Copy As String = IO.Path.Combine(ServerInfo.FileStorageFolder, Item(1))
+        Try
+            If IsInsideFolder(ServerInfo.FileStorageFolder, Folder) AndAlso IsInsideFolder(ServerInfo.FileStorageFolder, Copy) AndAlso IO.Directory.Exists(Folder) Then My.Computer.FileSystem.CopyDirectory(Folder, Copy, True)
+        Catch
+        End Try
         SendMemo(Item(1), ProcessInfo.ProcessClass.UserID, Field(0), Field(1), Field(2), Item(2), Field(3), Field(4))
         Reply(ProcessInfo, Crypt2, True)
     End Sub
@@ -489,7 +503,7 @@ Public Class Class_Process
             Reply(ProcessInfo, Crypt2, False)
             Exit Sub
         End If
-        For Each UserID As String In Split(Unread, vbETX)
+        For Each UserID As String In Split(Unread, vbEOT)
             Tell(UserID, "BO1" & Crypt2.EncryptData(MemoID))
         Next
         Reply(ProcessInfo, Crypt2, True)
@@ -623,7 +637,7 @@ Public Class Class_Process
     End Sub
 
     Public Sub ProcessDialogList(ByVal ProcessInfo As ProcessInfoType)
-        Dim List As String = Rows("Select ID, Title, DialogDate From TB_Dialog Where UserID = @P0 Order By DialogDate Desc", ProcessInfo.ProcessClass.UserID)
+        Dim List As String = Rows("Select ID, Title, DialogDate, Data From TB_Dialog Where UserID = @P0 Order By DialogDate Desc", ProcessInfo.ProcessClass.UserID)
         Reply(ProcessInfo, Crypt2, List IsNot Nothing, List)
     End Sub
 
@@ -634,7 +648,7 @@ Public Class Class_Process
 
 #Region "FILE"
     Private Sub FileRequest(ByVal ProcessInfo As ProcessInfoType)
-        Answer(ProcessInfo, Crypt4, Command(ProcessInfo) & FileWork(ServerInfo.FileStorageFolder, Command(ProcessInfo), Items(ProcessInfo, Crypt4)))
+        Answer(ProcessInfo, Crypt4, Command(ProcessInfo) & FileWork(ServerInfo.FileStorageFolder1, Command(ProcessInfo), Items(ProcessInfo, Crypt4)))
     End Sub
 
     Public Sub ProcessUpload(ByVal ProcessInfo As ProcessInfoType)
@@ -670,7 +684,7 @@ Public Class Class_Process
     ''' </summary>
     Public Sub VBDB(ByVal ProcessInfo As ProcessInfoType)
         Dim Name As String = Items(ProcessInfo, Crypt4)(0)
-        Dim FilePath As String = StorePath(ServerInfo.FileStorageFolder, Name)
+        Dim FilePath As String = StorePath(ServerInfo.FileStorageFolder1, Name)
         If FilePath Is Nothing OrElse Not IO.File.Exists(FilePath) Then
             Reply(ProcessInfo, Crypt4, False)
             Exit Sub

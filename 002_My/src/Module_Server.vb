@@ -73,6 +73,7 @@ Public Module Module_Server
     Public Const ExtendPort As Integer = 38001
     Public Const vbSTX As String = Chr(2)
     Public Const vbETX As String = Chr(3)
+    Public Const vbEOT As String = Chr(4)
     Public UserClassList As Dictionary(Of String, Class_User)
     Public MemoClassList As Dictionary(Of String, Class_Memo)
     Public ExtendClassList As Dictionary(Of String, Class_Extend)

@@ -2,7 +2,7 @@ Imports Xunit
 
 Public Class FileTests
     <Fact>
-    Public Sub AFileIsUploadedListedDownloadedWholeAndDeleted()
+    Public Sub AFileIsUploadedListedDownloadedWholeAndDeletedInAStoreApartFromMemosAndPictures()
         StartServer()
         Dim Client As Class_Client = Class_Client.OnLine("file-a")
         Dim Content(PieceSize + 10) As Byte
@@ -26,12 +26,18 @@ Public Class FileTests
         For Each Store As String In {"", ".", "자료\.."}
             Assert.Equal("TC0", Client.Ask("TC", Store))
         Next
-        Assert.True(IO.File.Exists(IO.Path.Combine(ServerInfo.FileStorageFolder, "자료", "보고서.bin")))
+        Assert.True(IO.File.Exists(IO.Path.Combine(ServerInfo.FileStorageFolder1, "자료", "보고서.bin")))
         Assert.Equal("TC1", Client.Ask("TC", "자료\보고서.bin"))
         Assert.Equal("WA1", Client.Ask("WA", "자료"))
         Assert.Equal("TC0", Client.Ask("TC", "자료\보고서.bin"))
         Assert.Equal("TA0", Client.Ask("TA", "..\밖.bin" & Chr(2) & "0" & Chr(2) & "AAAA"))
         Assert.Equal("TE0", Client.Ask("TE", "..\밖.bin"))
+
+        Assert.Equal("CB1AQID", Client.Ask("CB", "AQID"))
+        Assert.Equal("BH1", Client.Ask("BH", "M-file" & Chr(2) & "빈.txt" & Chr(2) & "0"))
+        Assert.Equal("TB0", Client.Ask("TB", "Profile\file-a.jpg" & Chr(2) & "0"))
+        Assert.Equal("TB0", Client.Ask("TB", "M-file\빈.txt" & Chr(2) & "0"))
+        Assert.Equal("TC0", Client.Ask("TC", "M-file"))
         Client.Close()
     End Sub
 End Class

@@ -32,6 +32,41 @@ Public Class MemoTests
     End Sub
 
     <Fact>
+    Public Sub MemosWithSeveralRecipientsAndAttachmentsListAsWholeRows()
+        StartServer()
+        Run("Delete From TB_GetMemoBox Where DestinationID = @P0; Delete From TB_SendMemoBox Where SenderID = @P1", "list-b", "list-a")
+        Dim Sender As Class_Client = Class_Client.OnLine("list-a")
+        For Each MemoID As String In {"L1", "L2"}
+            Assert.Equal("AS1", Sender.Ask("AS", String.Join(Chr(2), {MemoID, "list-a", "", "font", "내용", "Fa.bin" & Chr(3) & "Fb.txt" & Chr(3), "제목", "list-b,list-c", "L"})))
+        Next
+        Dim Recipient As Class_Client = Class_Client.OnLine("list-b")
+        For Each List As String In {Recipient.Ask("BA"), Sender.Ask("BB")}
+            Dim Row() As String = Split(Mid(List, 4), Chr(4))
+            Assert.Equal(2, Row.Length)
+            Assert.Equal(Split(Row(0), Chr(2)).Length, Split(Row(1), Chr(2)).Length)
+            Assert.EndsWith(Chr(2) & "Fa.bin" & Chr(3) & "Fb.txt" & Chr(3), Row(1))
+        Next
+        Sender.Close()
+        Recipient.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AForwardedMemoHasItsOwnCopyOfTheAttachments()
+        StartServer()
+        Dim MemoID As String = "F" & Now.Ticks
+        Dim Sender As Class_Client = Class_Client.OnLine("forward-a")
+        Assert.Equal("BH1", Sender.Ask("BH", MemoID & Chr(2) & "a.bin" & Chr(2) & "3"))
+        Assert.Equal("BI1", Sender.Ask("BI", MemoID & Chr(2) & "AQID"))
+        Assert.Equal("AS1", Sender.Ask("AS", String.Join(Chr(2), {MemoID, "forward-a", "", "font", "내용", "Fa.bin" & Chr(3), "제목", "forward-b", "L"})))
+        Dim Forwarder As Class_Client = Class_Client.OnLine("forward-b")
+        Assert.Equal("AY1", Forwarder.Ask("AY", MemoID & Chr(2) & MemoID & "-2" & Chr(2) & "forward-c"))
+        Assert.Equal("BJ13", Forwarder.Ask("BJ", MemoID & "-2" & Chr(2) & "a.bin"))
+        Assert.Equal("BK1AQID", Forwarder.Ask("BK", MemoID & "-2" & Chr(2) & "a.bin" & Chr(2) & "0"))
+        Sender.Close()
+        Forwarder.Close()
+    End Sub
+
+    <Fact>
     Public Sub AReservedMemoIsDeliveredWhenItsTimeComesAndNotBefore()
         StartServer()
         Run("Delete From FileC Where F3 = @P0", "reserve-a")

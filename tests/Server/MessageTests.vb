@@ -33,13 +33,13 @@ Public Class MessageTests
     End Sub
 
     <Fact>
-    Public Sub ADialogIsSavedListedAndDeleted()
+    Public Sub ADialogIsSavedListedWithItsTextAndDeleted()
         StartServer()
         Run("Delete From TB_Dialog Where UserID = @P0", "dialog-a")
         Dim Client As Class_Client = Class_Client.OnLine("dialog-a")
         Assert.Equal("DA1", Client.Ask("DA", "회의" & Chr(2) & "대화 내용"))
         Dim Listed As String = Client.Ask("DB")
-        Assert.Matches("^DB1\d+" & Chr(2) & "회의" & Chr(2) & "\d{14}$", Listed)
+        Assert.Matches("^DB1\d+" & Chr(2) & "회의" & Chr(2) & "\d{14}" & Chr(2) & "대화 내용$", Listed)
         Dim ID As String = Mid(Listed, 4, InStr(Listed, Chr(2)) - 4)
         Assert.Equal("DC0", Class_Client.OnLine("dialog-b").Ask("DC", ID))
         Assert.Equal("DC1", Client.Ask("DC", ID))

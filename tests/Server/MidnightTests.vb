@@ -25,4 +25,28 @@ Public Class MidnightTests
         Assert.Equal(0, Database.ExecuteCount("Select Count(*) From TB_Log Where xDate < '" & Format(Now.AddMonths(-6), "yyyyMMdd") & "'"))
         Database.Disconnect()
     End Sub
+
+    <Fact>
+    Public Sub MemoDelDeletesOldMemoFoldersButNeitherTheFileStoreNorProfilePictures()
+        StartServer()
+        WriteRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "KeepDay", 15)
+        AddUser("keep-a", "1")
+        Dim Client As Class_Client = Class_Client.OnLine("keep-a")
+        Assert.Equal("CB1AQID", Client.Ask("CB", "AQID"))
+        Assert.Equal("TD1", Client.Ask("TD", "보관함"))
+        Assert.Equal("TA1", Client.Ask("TA", "보관함\문서.bin" & Chr(2) & "0" & Chr(2) & "AQID"))
+        Assert.Equal("BH1", Client.Ask("BH", "M-old" & Chr(2) & "빈.txt" & Chr(2) & "0"))
+        Dim Picture As String = Split(Client.Ask("AT", "keep-a"), Chr(2))(4)
+        Dim Folders As New List(Of String) From {IO.Path.GetDirectoryName(Picture)}
+        Folders.AddRange(IO.Directory.GetDirectories(ServerInfo.FileStorageFolder))
+        Folders.AddRange(IO.Directory.GetDirectories(ServerInfo.FileStorageFolder1))
+        For Each Folder As String In Folders
+            IO.Directory.SetLastWriteTime(Folder, Now.AddDays(-16))
+        Next
+        GetType(Module_Server).GetMethod("MemoDel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Nothing, Nothing})
+        Assert.False(IO.Directory.Exists(IO.Path.Combine(ServerInfo.FileStorageFolder, "M-old")))
+        Assert.True(IO.File.Exists(Picture))
+        Assert.Equal("TB1AQID", Client.Ask("TB", "보관함\문서.bin" & Chr(2) & "0"))
+        Client.Close()
+    End Sub
 End Class

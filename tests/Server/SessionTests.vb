@@ -26,15 +26,19 @@ Public Class SessionTests
     End Sub
 
     <Fact>
-    Public Sub APrivateGroupIsCreatedWithItsFriends()
+    Public Sub APrivateGroupIsCreatedWithItsFriendsAndRenamedByTheIDItsCreationAnswers()
         StartServer()
         Run("Delete From TB_PrivateUser Where UserID = @P0; Delete From TB_PrivateGroup Where UserID = @P0", "group-a")
         Dim Client As Class_Client = Class_Client.OnLine("group-a")
-        Assert.Equal("AI1", Client.Ask("AI", "빈 그룹"))
-        Assert.Equal("OA1", Client.Ask("OA", "친구들" & Chr(2) & "friend-1" & Chr(3) & "friend-2"))
+        Dim Empty As String = Client.Ask("AI", "빈 그룹")
+        Assert.Matches("^AI1\d+$", Empty)
+        Dim Friends As String = Client.Ask("OA", "친구들" & Chr(2) & "friend-1" & Chr(3) & "friend-2")
+        Assert.Matches("^OA1\d+$", Friends)
+        Assert.NotEqual(Mid(Empty, 4), Mid(Friends, 4))
+        Assert.Equal("AJ1", Client.Ask("AJ", Mid(Friends, 4) & Chr(2) & "동료들"))
         Assert.Equal("MA11", Client.Ask("MA"))
         Dim Listed As String = Client.Ask("ME", "Select G.GroupName, U.FriendID From TB_PrivateGroup G Join TB_PrivateUser U On U.GroupID = G.GroupID Where G.UserID = 'group-a' Order By U.FriendID")
-        Assert.Equal("ME11002친구들" & Chr(4) & "friend-1" & Chr(4) & "친구들" & Chr(4) & "friend-2" & Chr(4), Listed)
+        Assert.Equal("ME11002동료들" & Chr(4) & "friend-1" & Chr(4) & "동료들" & Chr(4) & "friend-2" & Chr(4), Listed)
         Client.Close()
     End Sub
 
@@ -44,7 +48,7 @@ Public Class SessionTests
         Dim Client As Class_Client = Class_Client.OnLine("lee")
         Dim Picture As String = Convert.ToBase64String(New Byte() {1, 2, 3, 4})
         Assert.Equal("CB1" & Picture, Client.Ask("CB", Picture))
-        Assert.Equal(New Byte() {1, 2, 3, 4}, IO.File.ReadAllBytes(IO.Path.Combine(ServerInfo.FileStorageFolder, "Profile", "lee.jpg")))
+        Assert.Equal(New Byte() {1, 2, 3, 4}, IO.File.ReadAllBytes(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Profile", "lee.jpg")))
         Assert.Equal("CB0", Client.Ask("CB", "not Base64!"))
         Client.Close()
     End Sub
