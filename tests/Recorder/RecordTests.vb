@@ -14,42 +14,62 @@ Public Class RecordTests
         Loop
     End Sub
 
-    <Fact>
-    Public Sub RecordsTheDraggedAreaRoundedUpToEight()
+    ''' <summary>
+    ''' Starts the recorder with a drag from (Xa, Ya) to (Xb, Yb) over a red window at Red, and stops it after two seconds.
+    ''' </summary>
+    Private Shared Function RecordDrag(ByVal Xa As Integer, ByVal Ya As Integer, ByVal Xb As Integer, ByVal Yb As Integer, ByVal Red As Rectangle) As Form_Start
         Dim Start As Form_Start = My.MyProject.Forms.Form_Start
         Dim Drag As New Timer With {.Interval = 500}
         AddHandler Drag.Tick, Sub()
                                   Drag.Stop()
                                   Dim Selection As Form_Screen = My.MyProject.Forms.Form_Screen
-                                  Run(Selection, "Picture_01_MouseDown", Selection.Picture_01, New MouseEventArgs(MouseButtons.Left, 1, 10, 20, 0))
-                                  Run(Selection, "Picture_01_MouseMove", Selection.Picture_01, New MouseEventArgs(MouseButtons.Left, 0, 111, 70, 0))
-                                  Run(Selection, "Picture_01_MouseUp", Selection.Picture_01, New MouseEventArgs(MouseButtons.Left, 1, 111, 70, 0))
+                                  Run(Selection, "Picture_01_MouseDown", Selection.Picture_01, New MouseEventArgs(MouseButtons.Left, 1, Xa, Ya, 0))
+                                  Run(Selection, "Picture_01_MouseMove", Selection.Picture_01, New MouseEventArgs(MouseButtons.Left, 0, Xb, Yb, 0))
+                                  Run(Selection, "Picture_01_MouseUp", Selection.Picture_01, New MouseEventArgs(MouseButtons.Left, 1, Xb, Yb, 0))
                               End Sub
         Drag.Start()
-        Dim Below As New Form With {.BackColor = Color.Red, .FormBorderStyle = FormBorderStyle.None, .StartPosition = FormStartPosition.Manual, .Location = Point.Empty, .Size = New Size(200, 120)}
+        Dim Below As New Form With {.BackColor = Color.Red, .FormBorderStyle = FormBorderStyle.None, .StartPosition = FormStartPosition.Manual, .Bounds = Red}
         Below.Show()
         Start.Show()
-        Assert.Equal(New Rectangle(11, 21, 104, 56), Start.xArea)
         Assert.Contains("[녹화중]", Start.Label_01.Text)
-
         WaitFor(Function() Start.Label_01.Text.Contains("00:00:02"))
         Run(Start, "Button_03_Click", Nothing, EventArgs.Empty)
         WaitFor(Function() Start.Label_01.Text.Contains("[정지됨]"))
         Assert.Equal("녹화 도구 - [정지됨]", Start.Label_01.Text)
+        Below.Close()
+        Return Start
+    End Function
 
-        Dim Probe As New ProcessStartInfo("ffprobe", "-v error -select_streams v:0 -show_entries stream=width,height:format=duration -of default=nw=1 """ & Start.Label1.Text.Replace("\", "/") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Dim Report As String = Process.Start(Probe).StandardOutput.ReadToEnd
-        Assert.Contains("width=104", Report)
-        Assert.Contains("height=56", Report)
+    ''' <summary>
+    ''' The clip's width and height, and "red" when its frame at one second is red at (X, Y).
+    ''' </summary>
+    Private Shared Function Probe(ByVal Clip As String, ByVal X As Integer, ByVal Y As Integer) As String
+        Clip = Clip.Replace("\", "/")
+        Dim Report As String = Process.Start(New ProcessStartInfo("ffprobe", "-v error -select_streams v:0 -show_entries stream=width,height:format=duration -of default=nw=1 """ & Clip & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd
         Assert.True(Val(Mid(Report, InStr(Report, "duration=") + 9)) >= 1, Report)
         Dim Frame As New IO.MemoryStream
-        Process.Start(New ProcessStartInfo("ffmpeg", "-v error -ss 1 -i """ & Start.Label1.Text.Replace("\", "/") & """ -frames:v 1 -f rawvideo -pix_fmt rgb24 -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.BaseStream.CopyTo(Frame)
-        Dim Middle As Integer = (28 * 104 + 52) * 3 ' the red window below shows through the outline
-        Assert.True(Frame.ToArray(Middle) > 200 AndAlso Frame.ToArray(Middle + 1) < 60 AndAlso Frame.ToArray(Middle + 2) < 60, String.Join(",", Frame.ToArray.Skip(Middle).Take(3)))
-        Below.Close()
+        Process.Start(New ProcessStartInfo("ffmpeg", "-v error -ss 1 -i """ & Clip & """ -frames:v 1 -f rawvideo -pix_fmt rgb24 -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.BaseStream.CopyTo(Frame)
+        Dim Line() As String = Split(Report, vbLf)
+        Dim Pixel() As Byte = Frame.ToArray.Skip((Y * Val(Mid(Line(0), 7)) + X) * 3).Take(3).ToArray
+        Return Line(0) & " " & Line(1) & " " & If(Pixel(0) > 200 AndAlso Pixel(1) < 60 AndAlso Pixel(2) < 60, "red", String.Join(",", Pixel))
+    End Function
+
+    <Fact>
+    Public Sub RecordsTheDraggedAreaRoundedUpToEight()
+        Dim Start As Form_Start = RecordDrag(10, 20, 111, 70, New Rectangle(0, 0, 200, 120))
+        Assert.Equal(New Rectangle(11, 21, 104, 56), Start.xArea)
+        Assert.Equal("width=104 height=56 red", Probe(Start.Label1.Text, 52, 28)) ' the red window below shows through the outline
 
         Start.xRec.Start("/proc/unwritable/clip.mp4", Start.xArea)
         Assert.Equal("녹화 도구 - [녹화오류]", Start.Label_01.Text)
+        Start.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AWholeScreenDragRecordsTheWholeScreen()
+        Dim Bounds As Rectangle = Screen.PrimaryScreen.Bounds
+        Dim Start As Form_Start = RecordDrag(0, 0, Bounds.Width - 1, Bounds.Height - 1, New Rectangle(Bounds.Width - 100, Bounds.Height - 100, 100, 100))
+        Assert.Equal("width=" & Bounds.Width & " height=" & Bounds.Height & " red", Probe(Start.Label1.Text, Bounds.Width - 2, Bounds.Height - 2))
         Start.Close()
     End Sub
 
