@@ -460,10 +460,10 @@ Public Class Class_Process
             Exit Sub
         End If
         Dim Field() As String = Split(Memo, vbSTX)
-        Dim Folder As String = IO.Path.Combine(ServerInfo.FileStorageFolder, Item(0))
-        Dim Copy As String = IO.Path.Combine(ServerInfo.FileStorageFolder, Item(1))
+        Dim Folder As String = MemoFolder(Item(0))
+        Dim Copy As String = MemoFolder(Item(1))
         Try
-            If IsInsideFolder(ServerInfo.FileStorageFolder, Folder) AndAlso IsInsideFolder(ServerInfo.FileStorageFolder, Copy) AndAlso IO.Directory.Exists(Folder) Then My.Computer.FileSystem.CopyDirectory(Folder, Copy, True)
+            If Folder IsNot Nothing AndAlso Copy IsNot Nothing AndAlso IO.Directory.Exists(Folder) Then My.Computer.FileSystem.CopyDirectory(Folder, Copy, True)
         Catch
         End Try
         SendMemo(Item(1), ProcessInfo.ProcessClass.UserID, Field(0), Field(1), Field(2), Item(2), Field(3), Field(4))
@@ -510,12 +510,22 @@ Public Class Class_Process
     End Sub
 
     ''' <summary>
+    ''' FileStorageFolder\MemoID, or Nothing when the ID leaves the file store.
+    ''' </summary>
+    Private Function MemoFolder(ByVal MemoID As String) As String
+        Dim Folder As String = IO.Path.Combine(ServerInfo.FileStorageFolder, MemoID)
+        If IsInsideFolder(ServerInfo.FileStorageFolder, Folder) Then Return Folder
+        Return Nothing
+    End Function
+
+    ''' <summary>
     ''' FileStorageFolder\MemoID\FileName, or Nothing when the name leaves the memo's folder.
     ''' </summary>
     Private Function MemoFile(ByVal MemoID As String, ByVal FileName As String) As String
-        Dim MemoFolder As String = IO.Path.Combine(ServerInfo.FileStorageFolder, MemoID)
-        Dim FilePath As String = IO.Path.Combine(MemoFolder, FileName)
-        If IsInsideFolder(ServerInfo.FileStorageFolder, MemoFolder) AndAlso IsInsideFolder(MemoFolder, FilePath) Then Return FilePath
+        Dim Folder As String = MemoFolder(MemoID)
+        If Folder Is Nothing Then Return Nothing
+        Dim FilePath As String = IO.Path.Combine(Folder, FileName)
+        If IsInsideFolder(Folder, FilePath) Then Return FilePath
         Return Nothing
     End Function
 
