@@ -37,14 +37,7 @@ Public Class Class_Record
         Return Dark
     End Function
 
-    ''' <summary>
-    ''' Records the area, moved in by its overhang past the screen's edge and cut to the screen's size
-    ''' where it is larger, since both grabbers refuse an area outside the screen.
-    ''' </summary>
     Public Sub Start(ByVal FilePath As String, ByVal Area As Rectangle)
-        Dim Bounds As Rectangle = Screen.PrimaryScreen.Bounds
-        Area.Size = New Size(Math.Min(Area.Width, Bounds.Width), Math.Min(Area.Height, Bounds.Height))
-        Area.Location = New Point(Math.Min(Area.X, Bounds.Right - Area.Width), Math.Min(Area.Y, Bounds.Bottom - Area.Height))
         Dim Mouse As Integer = If(Software.Mouse, 1, 0)
         Dim Input As String
         If Environment.OSVersion.Platform = PlatformID.Win32NT Then

@@ -51,6 +51,11 @@ Partial Public Class Form_Start
         ' A zero-size selection survives the rounding as 0, so this floor makes it at least 8.
         If xArea.Width < 8 Then xArea.Width = 8
         If xArea.Height < 8 Then xArea.Height = 8
+        ' The area is moved in by its overhang past the screen's edge and cut to the screen's size where
+        ' it is larger, since both grabbers refuse an area outside the screen and the outline goes round it.
+        Dim Bounds As Rectangle = Screen.PrimaryScreen.Bounds
+        xArea.Size = New Size(Math.Min(xArea.Width, Bounds.Width), Math.Min(xArea.Height, Bounds.Height))
+        xArea.Location = New Point(Math.Min(xArea.X, Bounds.Right - xArea.Width), Math.Min(xArea.Y, Bounds.Bottom - xArea.Height))
         ' The outline window sits 3 px outside the area on each side, so 104 wide gives 110.
         Form_area.Left = xArea.Left - 3
         Form_area.Top = xArea.Top - 3

@@ -68,8 +68,8 @@ Public Class RecordTests
     <Fact>
     Public Sub AWholeScreenDragRecordsTheWholeScreen()
         Dim Bounds As Rectangle = Screen.PrimaryScreen.Bounds
-        Dim Start As Form_Start = RecordDrag(0, 0, Bounds.Width - 1, Bounds.Height - 1, New Rectangle(Bounds.Width - 100, Bounds.Height - 100, 100, 100))
-        Assert.Equal("width=" & Bounds.Width & " height=" & Bounds.Height & " red", Probe(Start.Label1.Text, Bounds.Width - 2, Bounds.Height - 2))
+        Dim Start As Form_Start = RecordDrag(0, 0, Bounds.Width - 1, Bounds.Height - 1, New Rectangle(0, Bounds.Height - 100, 100, 100))
+        Assert.Equal("width=" & Bounds.Width & " height=" & Bounds.Height & " red", Probe(Start.Label1.Text, 0, Bounds.Height - 50)) ' the screen, not the outline, in the first column
         Start.Close()
     End Sub
 
