@@ -321,8 +321,10 @@ Public Class Class_Process
         Reply(ProcessInfo, Crypt2, Execute("Insert Into TB_PrivateGroup (UserID, GroupName) Values (@P0, @P1)", ProcessInfo.ProcessClass.UserID, Items(ProcessInfo, Crypt2)(0)) > 0, NewGroupID(ProcessInfo))
     End Sub
 
+    Private Const LastGroupID As String = "Select Max(GroupID) From TB_PrivateGroup Where UserID = @P0"
+
     Private Function NewGroupID(ByVal ProcessInfo As ProcessInfoType) As String
-        Return Rows("Select Max(GroupID) From TB_PrivateGroup Where UserID = @P0", ProcessInfo.ProcessClass.UserID)
+        Return Rows(LastGroupID, ProcessInfo.ProcessClass.UserID)
     End Function
 
     Public Sub ProcessRenamePrivateGroup(ByVal ProcessInfo As ProcessInfoType)
@@ -360,7 +362,7 @@ Public Class Class_Process
         Dim Values As New List(Of String) From {ProcessInfo.ProcessClass.UserID, Item(0)}
         Dim Sql As String = "Insert Into TB_PrivateGroup (UserID, GroupName) Values (@P0, @P1);"
         For Each Member As String In Split(Item(1), vbETX)
-            Sql &= " Insert Into TB_PrivateUser (UserID, GroupID, FriendID) Values (@P0, (Select Max(GroupID) From TB_PrivateGroup Where UserID = @P0), @P" & Values.Count & ");"
+            Sql &= " Insert Into TB_PrivateUser (UserID, GroupID, FriendID) Values (@P0, (" & LastGroupID & "), @P" & Values.Count & ");"
             Values.Add(Member)
         Next
         Reply(ProcessInfo, Crypt2, Execute(Sql, Values.ToArray) > 0, NewGroupID(ProcessInfo))

@@ -87,9 +87,7 @@ Public Class RecordTests
         Assert.True(Recorder.WaitForExit(15000))
         Assert.Empty(Process.GetProcessesByName("ffmpeg"))
         Dim Clip As String = New IO.DirectoryInfo(My.Computer.FileSystem.SpecialDirectories.MyDocuments & "/dravazo").GetFiles("*.mp4").OrderBy(Function(File) File.LastWriteTime).Last.FullName
-        Dim Probe As New ProcessStartInfo("ffprobe", "-v error -show_entries format=duration -of default=nw=1 """ & Clip & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Dim Report As String = Process.Start(Probe).StandardOutput.ReadToEnd
-        Assert.True(Val(Mid(Report, InStr(Report, "duration=") + 9)) >= 1, Report)
+        Probe(Clip, 0, 0) ' asserts that the clip lasts a second or more
     End Sub
 
     <Fact>

@@ -75,7 +75,7 @@ Public Class MemoTests
         Dim Fields() As String = {"R1", "reserve-a", "", "font", "예약", "", "제목", "reserve-b", "L"}
         Assert.Equal("AU1", Sender.Ask("AU", String.Join(Chr(2), Fields) & Chr(2) & Format(Now.AddMinutes(-1), "yyyyMMddHHmmss")))
         Assert.Equal("AU1", Sender.Ask("AU", String.Join(Chr(2), Fields).Replace("R1", "R2") & Chr(2) & Format(Now.AddDays(1), "yyyyMMddHHmmss")))
-        GetType(Module_Server).GetMethod("DatabaseProcess", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Nothing, Nothing})
+        Tick("DatabaseProcess")
         Fields(2) = "reserve-b"
         Assert.Equal("AS1" & String.Join(Chr(2), Fields), Recipient.Receive)
         Dim Left As String = Sender.Ask("HA")

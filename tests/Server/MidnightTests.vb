@@ -15,7 +15,7 @@ Public Class MidnightTests
             Run("Insert Into TB_GetMemoBox (MemoID, DestinationID, SenderID, ReadFlag, MemoDate) Values (@P0, 'b', 'a', '0', @P1); Insert Into TB_SendDetailMemoBox (MemoID, DestinationID, ReadFlag, MemoDate) Values (@P0, 'b', '0', @P1); Insert Into TB_SendMemoBox (MemoID, SenderID, MemoDate) Values (@P0, 'a', @P1)", MemoID, Format(Now.AddDays(-Age), "yyyyMMddHHmmss"))
         Next
         Run("Insert Into TB_Log (xDate) Values (@P0)", Format(Now.AddMonths(-7), "yyyyMMddHHmmss"))
-        GetType(Module_Server).GetMethod("MemoDel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Nothing, Nothing})
+        Tick("MemoDel")
         Dim Database As New Class_Database
         Database.Connect()
         For Each Box As String In {"TB_GetMemoBox", "TB_SendDetailMemoBox", "TB_SendMemoBox"}
@@ -43,7 +43,7 @@ Public Class MidnightTests
         For Each Folder As String In Folders
             IO.Directory.SetLastWriteTime(Folder, Now.AddDays(-16))
         Next
-        GetType(Module_Server).GetMethod("MemoDel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Nothing, Nothing})
+        Tick("MemoDel")
         Assert.False(IO.Directory.Exists(IO.Path.Combine(ServerInfo.FileStorageFolder, "M-old")))
         Assert.True(IO.File.Exists(Picture))
         Assert.Equal("TB1AQID", Client.Ask("TB", "보관함\문서.bin" & Chr(2) & "0"))

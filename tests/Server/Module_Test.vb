@@ -36,4 +36,11 @@ Module Module_Test
     Public Sub AddUser(ByVal UserID As String, ByVal Password As String)
         Run("Delete From TB_User Where UserID = @P0; Insert Into TB_User (UserID, Password, UserName, State, LoginFlag) Values (@P0, @P1, @P0, '0', '0')", UserID, Password)
     End Sub
+
+    ''' <summary>
+    ''' Runs one of Module_Server's timer handlers, as a tick of its timer would.
+    ''' </summary>
+    Public Sub Tick(ByVal Handler As String)
+        GetType(Module_Server).GetMethod(Handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Nothing, Nothing})
+    End Sub
 End Module
