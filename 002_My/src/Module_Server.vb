@@ -755,7 +755,7 @@ Public Module Module_Server
                         Dim Work As String = ""
 
                         If FileName <> "" Then
-                            Dim MemoFolder As String = ServerInfo.FileStorageFolder & ".\" & MemoID
+                            Dim MemoFolder As String = ServerInfo.FileStorageFolder & "\" & MemoID
                             If IsInsideFolder(ServerInfo.FileStorageFolder, MemoFolder) Then
                                 Try
                                     My.Computer.FileSystem.CreateDirectory(MemoFolder)
@@ -769,8 +769,8 @@ Public Module Module_Server
                                 If DoB(i) <> "" Then
                                     Work &= "F" & DoB(i) & vbETX
 
-                                    Dim SourceFile As String = ServerInfo.FileStorageFolder & ".\" & MemoID & "_" & DoB(i)
-                                    Dim TargetFile As String = ServerInfo.FileStorageFolder & ".\" & MemoID & "\" & DoB(i)
+                                    Dim SourceFile As String = ServerInfo.FileStorageFolder & "\" & MemoID & "_" & DoB(i)
+                                    Dim TargetFile As String = ServerInfo.FileStorageFolder & "\" & MemoID & "\" & DoB(i)
                                     Try
                                         If IsInsideFolder(ServerInfo.FileStorageFolder, SourceFile) AndAlso IsInsideFolder(MemoFolder, TargetFile) Then
                                             My.Computer.FileSystem.MoveFile(SourceFile, TargetFile, True)
@@ -794,7 +794,7 @@ Public Module Module_Server
                         Dim Work As String = ""
 
                         If FileName <> "" Then
-                            Dim MemoFolder As String = ServerInfo.FileStorageFolder & ".\" & MemoID
+                            Dim MemoFolder As String = ServerInfo.FileStorageFolder & "\" & MemoID
                             If IsInsideFolder(ServerInfo.FileStorageFolder, MemoFolder) Then
                                 Try
                                     My.Computer.FileSystem.CreateDirectory(MemoFolder)
@@ -806,8 +806,8 @@ Public Module Module_Server
                             For i As Integer = 0 To DoB.Length - 3 Step 2
                                 If DoB(i) <> "" Then
                                     Work &= "F" & DoB(i) & vbETX
-                                    Dim SourceFile As String = ServerInfo.FileStorageFolder & ".\" & MemoID & "_" & DoB(i)
-                                    Dim TargetFile As String = ServerInfo.FileStorageFolder & ".\" & MemoID & "\" & DoB(i)
+                                    Dim SourceFile As String = ServerInfo.FileStorageFolder & "\" & MemoID & "_" & DoB(i)
+                                    Dim TargetFile As String = ServerInfo.FileStorageFolder & "\" & MemoID & "\" & DoB(i)
                                     Try
                                         If IsInsideFolder(ServerInfo.FileStorageFolder, SourceFile) AndAlso IsInsideFolder(MemoFolder, TargetFile) Then
                                             My.Computer.FileSystem.MoveFile(SourceFile, TargetFile, True)
@@ -832,7 +832,7 @@ Public Module Module_Server
                         Dim FolderName As String = Guid.NewGuid.ToString & "-" & UserID
 
                         If FileName <> "" Then
-                            Dim PlanFolder As String = ServerInfo.FileStorageFolder1 & ".\" & FolderName
+                            Dim PlanFolder As String = ServerInfo.FileStorageFolder1 & "\" & FolderName
                             If IsInsideFolder(ServerInfo.FileStorageFolder1, PlanFolder) Then
                                 Try
                                     My.Computer.FileSystem.CreateDirectory(PlanFolder)
@@ -843,8 +843,8 @@ Public Module Module_Server
                             Dim DoB() As String = Split(FileName, vbSTX)
                             For i As Integer = 0 To DoB.Length - 1
                                 If DoB(i) <> "" Then
-                                    Dim SourceFile As String = ServerInfo.FileStorageFolder1 & ".\" & DoB(i)
-                                    Dim TargetFile As String = ServerInfo.FileStorageFolder1 & ".\" & FolderName & "\" & Mid(DoB(i), 15)
+                                    Dim SourceFile As String = ServerInfo.FileStorageFolder1 & "\" & DoB(i)
+                                    Dim TargetFile As String = ServerInfo.FileStorageFolder1 & "\" & FolderName & "\" & Mid(DoB(i), 15)
                                     Try
                                         If IsInsideFolder(ServerInfo.FileStorageFolder1, SourceFile) AndAlso IsInsideFolder(PlanFolder, TargetFile) Then
                                             My.Computer.FileSystem.MoveFile(SourceFile, TargetFile, True)
@@ -971,7 +971,7 @@ Public Module Module_Server
         End Try
 
         Try
-            My.Computer.FileSystem.WriteAllText(My.Application.Info.DirectoryPath & ".\" & FolderName & ".\" & FileName, Data, True)
+            My.Computer.FileSystem.WriteAllText(My.Application.Info.DirectoryPath & ".\" & FolderName & "\" & FileName, Data, True)
         Catch
         End Try
     End Sub

@@ -40,4 +40,36 @@ Public Class FileTests
         Assert.Equal("TC0", Client.Ask("TC", "M-file"))
         Client.Close()
     End Sub
+
+    <Fact>
+    Public Sub ConvertFileMovesTheOldLayoutsAttachmentsAndDocumentsIntoTheirFoldersOnce()
+        StartServer()
+        Dim MemoID As String = "old-" & Now.Ticks
+        Dim Content(39999) As Byte
+        Call New Random(5).NextBytes(Content)
+        IO.File.WriteAllBytes(IO.Path.Combine(ServerInfo.FileStorageFolder, MemoID & "_a.bin"), Content)
+        IO.File.WriteAllBytes(IO.Path.Combine(ServerInfo.FileStorageFolder, MemoID & "_b.bin"), {1, 2, 3})
+        IO.File.WriteAllBytes(IO.Path.Combine(ServerInfo.FileStorageFolder1, "20261201120000" & MemoID & ".txt"), Content)
+        Run("Delete From TB_Convert")
+        Run("Delete From TB_PLAN Where UserID = 'conv-a'; Insert Into TB_PLAN (UserID, Data4) Values ('conv-a', @P2); Insert Into TB_SendMemoBox (MemoID, SenderID, FileName, MemoDate) Values (@P0, 'kim', @P1, '20261201120000'); Insert Into TB_GetMemoBox (MemoID, DestinationID, SenderID, FileName, ReadFlag, MemoDate) Values (@P0, 'lee', 'kim', @P1, '0', '20261201120000')", MemoID, "a.bin" & Chr(3) & "40000" & Chr(3) & "b.bin" & Chr(3) & "3" & Chr(3), "20261201120000" & MemoID & ".txt")
+        ConvertFile()
+        Assert.Equal(Content, IO.File.ReadAllBytes(IO.Path.Combine(ServerInfo.FileStorageFolder, MemoID, "a.bin")))
+        Assert.Equal(New Byte() {1, 2, 3}, IO.File.ReadAllBytes(IO.Path.Combine(ServerInfo.FileStorageFolder, MemoID, "b.bin")))
+        Assert.Empty(IO.Directory.GetFiles(ServerInfo.FileStorageFolder, MemoID & "_*"))
+        Dim Database As New Class_Database
+        Database.Connect()
+        For Each Box As String In {"TB_SendMemoBox", "TB_GetMemoBox"}
+            Assert.Equal(1, Database.ExecuteCount("Select Count(*) From " & Box & " Where MemoID = '" & MemoID & "' And FileName = 'Fa.bin" & Chr(3) & "Fb.bin" & Chr(3) & "'"))
+        Next
+        Database.ExecuteRead("Select Data4 From TB_PLAN Where UserID = 'conv-a'")
+        Database.ReadNext()
+        Dim Folder As String = Database.Read(0)
+        Database.Close()
+        Assert.Matches("^[0-9a-f-]{36}-conv-a$", Folder)
+        Assert.Equal(Content, IO.File.ReadAllBytes(IO.Path.Combine(ServerInfo.FileStorageFolder1, Folder, MemoID & ".txt")))
+
+        ConvertFile()
+        Assert.Equal(1, Database.ExecuteCount("Select Count(*) From TB_PLAN Where Data4 = '" & Folder & "'"))
+        Database.Disconnect()
+    End Sub
 End Class

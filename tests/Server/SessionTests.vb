@@ -5,11 +5,18 @@ Public Class SessionTests
     Public Sub ALoginRefusesAWrongPasswordAndPutsTheUserOnLine()
         StartServer()
         AddUser("login-a", "암호1")
+        Dim Log As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "접속로그" & Format(Now, "yyyyMM"), Format(Now, "yyyyMMdd") & ".Txt")
+        Dim Before As Integer = If(IO.File.Exists(Log), IO.File.ReadAllText(Log).Length, 0)
         Dim Client As New Class_Client(TestPort)
         Assert.Equal("AB0", Client.Ask("AB", "login-a" & Chr(2) & "틀린암호" & Chr(2) & "127.0.0.1"))
         Assert.False(UserClassList.ContainsKey("login-a"))
         Assert.StartsWith("AB1login-a" & Chr(2) & "login-a" & Chr(2) & Chr(2) & "0" & Chr(2), Client.Ask("AB", "login-a" & Chr(2) & "암호1" & Chr(2) & "127.0.0.1"))
         Assert.True(UserClassList.ContainsKey("login-a"))
+        Dim Limit As Date = Now.AddSeconds(5)
+        Do While Not (IO.File.Exists(Log) AndAlso IO.File.ReadAllText(Log).Length > Before) AndAlso Now < Limit
+            Threading.Thread.Sleep(50)
+        Loop
+        Assert.Contains("(127.0.0.1/127.0.0.1) [login-a] 로그인", Mid(IO.File.ReadAllText(Log), Before + 1))
         Client.Close()
     End Sub
 
