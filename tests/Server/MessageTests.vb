@@ -22,10 +22,7 @@ Public Class MessageTests
         Dim Writer As Class_Client = Class_Client.OnLine("doc-a")
         Dim Reader As Class_Client = Class_Client.OnLine("doc-b")
         Reader.Send("UA", "문서7" & Chr(2) & "열기")
-        Dim Limit As Date = Now.AddSeconds(5)
-        Do Until (DocUser.ContainsKey("문서7") AndAlso DocUser("문서7").Contains("doc-b")) OrElse Now > Limit
-            Threading.Thread.Sleep(20)
-        Loop
+        WaitFor(Function() DocUser.ContainsKey("문서7") AndAlso DocUser("문서7").Contains("doc-b"))
         Writer.Send("UA", "문서7" & Chr(2) & "고침")
         Assert.Equal("UA1" & "문서7" & Chr(2) & "고침", Reader.Receive)
         Writer.Close()

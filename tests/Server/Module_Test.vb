@@ -38,6 +38,16 @@ Module Module_Test
     End Sub
 
     ''' <summary>
+    ''' Waits up to 5 s for what the server does after its answer, or on its own threads.
+    ''' </summary>
+    Public Sub WaitFor(ByVal Done As Func(Of Boolean))
+        Dim Limit As Date = Now.AddSeconds(5)
+        Do Until Done() OrElse Now > Limit
+            Threading.Thread.Sleep(50)
+        Loop
+    End Sub
+
+    ''' <summary>
     ''' Runs one of Module_Server's timer handlers, as a tick of its timer would.
     ''' </summary>
     Public Sub Tick(ByVal Handler As String)

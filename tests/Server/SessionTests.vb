@@ -12,10 +12,7 @@ Public Class SessionTests
         Assert.False(UserClassList.ContainsKey("login-a"))
         Assert.StartsWith("AB1login-a" & Chr(2) & "login-a" & Chr(2) & Chr(2) & "0" & Chr(2), Client.Ask("AB", "login-a" & Chr(2) & "암호1" & Chr(2) & "127.0.0.1"))
         Assert.True(UserClassList.ContainsKey("login-a"))
-        Dim Limit As Date = Now.AddSeconds(5)
-        Do While Not (IO.File.Exists(Log) AndAlso IO.File.ReadAllText(Log).Length > Before) AndAlso Now < Limit
-            Threading.Thread.Sleep(50)
-        Loop
+        WaitFor(Function() IO.File.Exists(Log) AndAlso IO.File.ReadAllText(Log).Length > Before)
         Assert.Contains("(127.0.0.1/127.0.0.1) [login-a] 로그인", Mid(IO.File.ReadAllText(Log), Before + 1))
         Client.Close()
     End Sub
@@ -65,10 +62,7 @@ Public Class SessionTests
         StartServer()
         Dim Client As Class_Client = Class_Client.OnLine("park")
         Client.Send("AC")
-        Dim Limit As Date = Now.AddSeconds(5)
-        Do While UserClassList.ContainsKey("park") AndAlso Now < Limit
-            Threading.Thread.Sleep(50)
-        Loop
+        WaitFor(Function() Not UserClassList.ContainsKey("park"))
         Assert.False(UserClassList.ContainsKey("park"))
         Client.Close()
     End Sub
