@@ -407,8 +407,7 @@ Public Class Class_Process
     ''' </summary>
     Public Sub ProcessSendMemo(ByVal ProcessInfo As ProcessInfoType)
         Dim Item() As String = Items(ProcessInfo, Crypt2)
-        SendMemo(Item(0), Item(1), Item(6), Item(4), Item(3), Item(7), Item(5), Item(8))
-        Reply(ProcessInfo, Crypt2, True)
+        Reply(ProcessInfo, Crypt2, SendMemo(Item(0), Item(1), Item(6), Item(4), Item(3), Item(7), Item(5), Item(8)))
     End Sub
 
     ''' <summary>
@@ -468,8 +467,7 @@ Public Class Class_Process
             If Folder IsNot Nothing AndAlso Copy IsNot Nothing AndAlso IO.Directory.Exists(Folder) Then My.Computer.FileSystem.CopyDirectory(Folder, Copy, True)
         Catch
         End Try
-        SendMemo(Item(1), ProcessInfo.ProcessClass.UserID, Field(0), Field(1), Field(2), Item(2), Field(3), Field(4))
-        Reply(ProcessInfo, Crypt2, True)
+        Reply(ProcessInfo, Crypt2, SendMemo(Item(1), ProcessInfo.ProcessClass.UserID, Field(0), Field(1), Field(2), Item(2), Field(3), Field(4)))
     End Sub
 
     Public Sub ProcessReceiveMemoList(ByVal ProcessInfo As ProcessInfoType)

@@ -151,6 +151,7 @@ Public Module Module_Server
             CreateTableB()
         Catch
             StopService()
+            Throw
         End Try
     End Sub
     Private Sub ReadMax()
@@ -178,8 +179,9 @@ Public Module Module_Server
         If SqlCommand.Connect Then
             If SqlCommand.ExecuteRead(Sql) Then
                 Do While SqlCommand.ReadNext
-                    DeleteList.Add(SqlCommand.Read(0))
-                    SendMemo(SqlCommand.Read(1), SqlCommand.Read(2), SqlCommand.Read(3), SqlCommand.Read(4), SqlCommand.Read(5), SqlCommand.Read(6), SqlCommand.Read(7), SqlCommand.Read(8))
+                    If SendMemo(SqlCommand.Read(1), SqlCommand.Read(2), SqlCommand.Read(3), SqlCommand.Read(4), SqlCommand.Read(5), SqlCommand.Read(6), SqlCommand.Read(7), SqlCommand.Read(8)) Then
+                        DeleteList.Add(SqlCommand.Read(0))
+                    End If
                 Loop
             End If
         End If
@@ -265,7 +267,7 @@ Public Module Module_Server
             End If
         End If
     End Sub
-    Public Sub SendMemo(ByVal MemoID As String, ByVal SenderID As String, ByVal MemoTitle As String, ByVal MemoData As String, ByVal FontInfo As String, ByVal DestinationID As String, ByVal FileName As String, ByVal L5 As String)
+    Public Function SendMemo(ByVal MemoID As String, ByVal SenderID As String, ByVal MemoTitle As String, ByVal MemoData As String, ByVal FontInfo As String, ByVal DestinationID As String, ByVal FileName As String, ByVal L5 As String) As Boolean
         Dim SqlCommand As New Class_Database
         Dim DestinationList() As String
         Dim Sql As String
@@ -301,8 +303,10 @@ Public Module Module_Server
                         .DBCommand.Parameters.Item("@L5").Value = L5
 
                         .DBCommand.ExecuteNonQuery()
+                        SendMemo = True
                     End With
                 Catch
+                    Exit Function
                 Finally
                     SqlCommand.DBCommand.Parameters.Clear()
                 End Try
@@ -384,7 +388,7 @@ Public Module Module_Server
             SqlCommand.Disconnect()
             SqlCommand = Nothing
         End Try
-    End Sub
+    End Function
     Private Sub MainAcceptComplete(ByVal ar As IAsyncResult)
         Try
             Dim ClientSocket As Socket = MainSocket.EndAccept(ar)
@@ -394,14 +398,14 @@ Public Module Module_Server
             If MainSocket IsNot Nothing Then
                 MainSocket.Close()
                 MainSocket = Nothing
+                Try
+                    MainSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+                    MainSocket.Bind(New IPEndPoint(IPAddress.Any, ServerInfo.ServicePort))
+                    MainSocket.Listen(Integer.MaxValue)
+                    MainSocket.BeginAccept(AddressOf MainAcceptComplete, Nothing)
+                Catch
+                End Try
             End If
-            Try
-                MainSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
-                MainSocket.Bind(New IPEndPoint(IPAddress.Any, ServerInfo.ServicePort))
-                MainSocket.Listen(Integer.MaxValue)
-                MainSocket.BeginAccept(AddressOf MainAcceptComplete, Nothing)
-            Catch
-            End Try
         End Try
     End Sub
     Private Sub ExtendAcceptComplete(ByVal ar As IAsyncResult)
@@ -413,14 +417,14 @@ Public Module Module_Server
             If ExtendSocket IsNot Nothing Then
                 ExtendSocket.Close()
                 ExtendSocket = Nothing
+                Try
+                    ExtendSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+                    ExtendSocket.Bind(New IPEndPoint(IPAddress.Any, ServerInfo.ExtendPort))
+                    ExtendSocket.Listen(Integer.MaxValue)
+                    ExtendSocket.BeginAccept(AddressOf ExtendAcceptComplete, Nothing)
+                Catch
+                End Try
             End If
-            Try
-                ExtendSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
-                ExtendSocket.Bind(New IPEndPoint(IPAddress.Any, ServerInfo.ExtendPort))
-                ExtendSocket.Listen(Integer.MaxValue)
-                ExtendSocket.BeginAccept(AddressOf ExtendAcceptComplete, Nothing)
-            Catch
-            End Try
         End Try
     End Sub
     Public Sub StopService()
@@ -428,11 +432,15 @@ Public Module Module_Server
         MemoDelTimer.Enabled = False
 
         If MainSocket IsNot Nothing Then
-            MainSocket.Close()
+            Dim Listener As Socket = MainSocket
+            MainSocket = Nothing
+            Listener.Close()
         End If
 
         If ExtendSocket IsNot Nothing Then
-            ExtendSocket.Close()
+            Dim Listener As Socket = ExtendSocket
+            ExtendSocket = Nothing
+            Listener.Close()
         End If
 
         If EventThread1 IsNot Nothing Then

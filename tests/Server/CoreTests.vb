@@ -29,4 +29,24 @@ Public Class CoreTests
         Assert.Equal("MA11", New Class_Client(TestPort + 1).Ask("MA"))
         Assert.Equal("MA11", New Class_Client(TestPort).Ask("MA"))
     End Sub
+
+    <Fact>
+    Public Sub AStopClosesBothPortsAndAStartOnAPortInUseFails()
+        StartServer()
+        StopService()
+        Threading.Thread.Sleep(500)
+        Assert.ThrowsAny(Of Net.Sockets.SocketException)(Sub() Call New Net.Sockets.TcpClient("127.0.0.1", TestPort).Close())
+        Assert.ThrowsAny(Of Net.Sockets.SocketException)(Sub() Call New Net.Sockets.TcpClient("127.0.0.1", TestPort + 1).Close())
+        Dim InUse As New Net.Sockets.TcpListener(Net.IPAddress.Any, TestPort + 1)
+        InUse.Start()
+        Try
+            Assert.ThrowsAny(Of Net.Sockets.SocketException)(Sub() StartService())
+            Assert.ThrowsAny(Of Net.Sockets.SocketException)(Sub() Call New Net.Sockets.TcpClient("127.0.0.1", TestPort).Close())
+        Finally
+            InUse.Stop()
+        End Try
+        StartService()
+        Assert.Equal("MA11", New Class_Client(TestPort).Ask("MA"))
+        Assert.Equal("MA11", New Class_Client(TestPort + 1).Ask("MA"))
+    End Sub
 End Class

@@ -75,6 +75,13 @@ Public Class MemoTests
         Dim Fields() As String = {"R1", "reserve-a", "", "font", "예약", "", "제목", "reserve-b", "L"}
         Assert.Equal("AU1", Sender.Ask("AU", String.Join(Chr(2), Fields) & Chr(2) & Format(Now.AddMinutes(-1), "yyyyMMddHHmmss")))
         Assert.Equal("AU1", Sender.Ask("AU", String.Join(Chr(2), Fields).Replace("R1", "R2") & Chr(2) & Format(Now.AddDays(1), "yyyyMMddHHmmss")))
+        Run("Alter Table TB_SendMemoBox Rename To TB_SendMemoBoxAway") ' the sent box refuses the memo, which stays reserved
+        Try
+            Tick("DatabaseProcess")
+        Finally
+            Run("Alter Table TB_SendMemoBoxAway Rename To TB_SendMemoBox")
+        End Try
+        Assert.Contains(Chr(2) & "R1" & Chr(2), Sender.Ask("HA"))
         Tick("DatabaseProcess")
         Fields(2) = "reserve-b"
         Assert.Equal("AS1" & String.Join(Chr(2), Fields), Recipient.Receive)
