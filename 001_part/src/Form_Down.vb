@@ -63,8 +63,8 @@ Public Class Form_Down
     End Sub
 
     Private Function FileDownload(ByVal URL As String, ByVal FileName As String) As Boolean
-        Dim FileStream As IO.FileStream
-        Dim DownstreamStream As IO.Stream
+        Dim FileStream As IO.FileStream = Nothing
+        Dim DownstreamStream As IO.Stream = Nothing
         Dim DownloadRequest As System.Net.HttpWebRequest
         Dim DownResponse As System.Net.HttpWebResponse
         Dim buffer(4095) As Byte
@@ -92,7 +92,7 @@ Public Class Form_Down
                 ReadLen = DownstreamStream.Read(buffer, 0, 4096)
                 FileStream.Write(buffer, 0, ReadLen)
                 CurSize += ReadLen
-                Me.ProgressBar.Value = CInt(CurSize / FileSize * 100)
+                If FileSize > 0 Then Me.ProgressBar.Value = CInt(CurSize / FileSize * 100)
                 Application.DoEvents()
 
                 DownloaderLabel2.Text = CurSize & " / " & FileSize
@@ -104,6 +104,8 @@ Public Class Form_Down
             FileStream.Close()
             FileDownload = True
         Catch
+            If DownstreamStream IsNot Nothing Then DownstreamStream.Close()
+            If FileStream IsNot Nothing Then FileStream.Close()
             DownloaderLabel2.Text = "다운로드 실패"
             Application.DoEvents()
             FileDownload = False

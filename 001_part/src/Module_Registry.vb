@@ -2,12 +2,14 @@ Module Module_Registry
 
     Public Function ReadRegKey(ByVal KeyString As String, ByVal KeyName As String, ByVal DefaultValue As Object) As Object
         Try
-            ReadRegKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(KeyString).GetValue(KeyName)
+            Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(KeyString)
+                ReadRegKey = Key.GetValue(KeyName)
 
-            If ReadRegKey Is Nothing Then
-                Microsoft.Win32.Registry.CurrentUser.CreateSubKey(KeyString).SetValue(KeyName, DefaultValue)
-                ReadRegKey = DefaultValue
-            End If
+                If ReadRegKey Is Nothing Then
+                    Key.SetValue(KeyName, DefaultValue)
+                    ReadRegKey = DefaultValue
+                End If
+            End Using
 
             Microsoft.Win32.Registry.CurrentUser.Close()
         Catch
@@ -16,7 +18,9 @@ Module Module_Registry
     End Function
     Public Function WriteRegKey(ByVal KeyString As String, ByVal KeyName As String, ByVal KeyValue As Object) As Boolean
         Try
-            Microsoft.Win32.Registry.CurrentUser.CreateSubKey(KeyString).SetValue(KeyName, KeyValue)
+            Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(KeyString)
+                Key.SetValue(KeyName, KeyValue)
+            End Using
             Microsoft.Win32.Registry.CurrentUser.Close()
             WriteRegKey = True
         Catch
@@ -27,7 +31,9 @@ Module Module_Registry
     Public Function DeleteRegKey(ByVal KeyString As String, ByVal KeyName As String) As Boolean
         Try
             'HKEY_CURRENT_USER트리안에 있는 키의 값을 삭제
-            Microsoft.Win32.Registry.CurrentUser.OpenSubKey(KeyString, True).DeleteValue(KeyName)
+            Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(KeyString, True)
+                Key.DeleteValue(KeyName)
+            End Using
 
             Microsoft.Win32.Registry.CurrentUser.Close()
             DeleteRegKey = True
@@ -38,7 +44,7 @@ Module Module_Registry
     Public Function DeleteRegTree(ByVal KeyString As String) As Boolean
         Try
 
-            Microsoft.Win32.Registry.CurrentUser.DeleteSubKey(KeyString)
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(KeyString)
 
             Microsoft.Win32.Registry.CurrentUser.Close()
             DeleteRegTree = True
