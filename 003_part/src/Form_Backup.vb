@@ -34,26 +34,36 @@ Public Class Form_Backup
         Label_04.Text = "서버 서비스 정지"
         Application.DoEvents()
         ' The service is stopped before copying and started again afterwards. Each step waits up
-        ' to 30 seconds.
-        ServiceStop("LanlenixTogetherServer")
-
-        Label_04.Text = "파일 백업 준비"
-        Application.DoEvents()
-        xTotal = GetCount(ServerInfo.xSource)
-        xCurrent = 0
-        ProcessFile(ServerInfo.xSource)
+        ' to 30 seconds. Files are copied only once the service has stopped, and what fails is told.
+        xFail = 0
+        If ServiceStop("LanlenixTogetherServer") Then
+            Label_04.Text = "파일 백업 준비"
+            Application.DoEvents()
+            Try
+                xTotal = GetCount(ServerInfo.xSource)
+                xCurrent = 0
+                ProcessFile(ServerInfo.xSource)
+            Catch
+                xFail += 1
+            End Try
+            If xFail > 0 Then ShowMessageBox(Me, "알림", "백업하지 못한 파일이 있습니다.", "", True)
+        Else
+            xFail += 1
+            ShowMessageBox(Me, "알림", "서버 서비스를 정지하지 못해 백업하지 않았습니다.", "", True)
+        End If
 
         Label_04.Text = "서버 서비스 시작"
         Application.DoEvents()
-        ServiceStart("LanlenixTogetherServer")
+        If ServiceStart("LanlenixTogetherServer") = False Then ShowMessageBox(Me, "알림", "서버 서비스를 시작하지 못했습니다.", "", True)
 
-        Label_04.Text = "백업을 완료했습니다."
+        If xFail = 0 Then Label_04.Text = "백업을 완료했습니다."
         Me.BeginInvoke(New MethodInvoker(AddressOf Close))
 
     End Sub
 
     Private xTotal As Integer
     Private xCurrent As Integer
+    Private xFail As Integer
 
     Private Sub ProcessFile(ByVal Path As String)
         For Each aFile As String In Directory.GetFiles(Path)
@@ -84,7 +94,7 @@ Public Class Form_Backup
                     My.Computer.FileSystem.CopyFile(aFile, destFile, ServerInfo.xUseOver)
                 End If
             Catch
-
+                xFail += 1
             End Try
 
 
@@ -97,6 +107,7 @@ Public Class Form_Backup
                     ' The folder is created before recursing, so its files have a target.
                     My.Computer.FileSystem.CreateDirectory(destDir)
                 Catch
+                    xFail += 1
                 End Try
 
                 ProcessFile(aDir)
@@ -104,28 +115,36 @@ Public Class Form_Backup
         End If
     End Sub
 
-    Private Sub ServiceStart(ByVal Name As String)
+    Private Function ServiceStart(ByVal Name As String) As Boolean
         Dim ManagedService As New ServiceController(Name)
         Try
             If ManagedService.Status = ServiceControllerStatus.Stopped Then
                 ManagedService.Start()
                 ManagedService.WaitForStatus(ServiceControllerStatus.Running, New TimeSpan(0, 0, 30))
             End If
+            ServiceStart = True
         Catch
+            ServiceStart = False
         End Try
         ManagedService.Dispose()
-    End Sub
-    Private Sub ServiceStop(ByVal Name As String)
+    End Function
+    ''' <summary>
+    ''' False only when a running service did not stop.
+    ''' </summary>
+    Private Function ServiceStop(ByVal Name As String) As Boolean
         Dim ManagedService As New ServiceController(Name)
+        ServiceStop = True
         Try
             If ManagedService.Status = ServiceControllerStatus.Running Then
+                ServiceStop = False
                 ManagedService.Stop()
                 ManagedService.WaitForStatus(ServiceControllerStatus.Stopped, New TimeSpan(0, 0, 30))
+                ServiceStop = True
             End If
         Catch
         End Try
         ManagedService.Dispose()
-    End Sub
+    End Function
 
     Public Function GetCount(ByVal Folder As String) As Long
         Dim DirInfo As New DirectoryInfo(Folder)

@@ -169,6 +169,8 @@ Partial Public Class Form_Main
                     path = Application.StartupPath
                     System.Diagnostics.Process.Start(path + "\" + installexefile, "-install")
                 Catch
+                    ShowMessageBox(Me, "이지에듀 투게더 서버 관리자", "서버를 설치하지 못했습니다.", "", True)
+                    Return
                 End Try
                 Delay(300)
             End If
@@ -445,14 +447,13 @@ Partial Public Class Form_Main
                         If install = "" Then
                         Else
                             If sp <> "" AndAlso install = "1" Then
-                                ' This is a string comparison. "4.8.03761" and "4.5.51209" both
-                                ' pass, because '8' > '5' and '5' > '2' at the first differing
-                                ' character.
-                                If name >= "4.5.2" Then
+                                ' Compared as versions: 4.5.2 is "4.5.51209", so 4.5 ("4.5.50709") and
+                                ' 4.5.1 ("4.5.50938") stay below it and "4.8.03761" passes.
+                                If New Version(name) >= New Version("4.5.51209") Then
                                     닷넷설치여부 = True
                                 End If
                             ElseIf install = "1" Then
-                                If name >= "4.5.2" Then
+                                If New Version(name) >= New Version("4.5.51209") Then
                                     닷넷설치여부 = True
                                 End If
                             End If

@@ -186,6 +186,8 @@ Partial Public Class Form_Main
         Const BufferSize As Integer = 4096
         Dim WebReq As HttpWebRequest
         Dim WebRes As HttpWebResponse
+        Dim fStream As FileStream = Nothing
+        Dim MyData As IO.Stream = Nothing
 
         Try
             Panel1.Visible = True
@@ -194,7 +196,7 @@ Partial Public Class Form_Main
             Dim Buffer(BufferSize - 1) As Byte
             Dim Bytes As Integer
             Dim TotalByte As Integer, FileTotSize As Integer
-            Dim fStream As New FileStream(FileName, FileMode.Create)
+            fStream = New FileStream(FileName, FileMode.Create)
 
             Downlabel.Text = "서버 접속중.."
             Application.DoEvents()
@@ -205,7 +207,7 @@ Partial Public Class Form_Main
             Application.DoEvents()
             Thread.Sleep(500)
             WebRes = WebReq.GetResponse()
-            Dim MyData As IO.Stream = WebReq.GetResponse.GetResponseStream()
+            MyData = WebReq.GetResponse.GetResponseStream()
             FileTotSize = WebRes.ContentLength
             Downlabel.Text = "다운로드중.."
             Application.DoEvents()
@@ -215,7 +217,7 @@ Partial Public Class Form_Main
                 fStream.Write(Buffer, 0, Bytes)
                 TotalByte += Bytes
 
-                ProgressBar.Value = (TotalByte / FileTotSize) * 100
+                If FileTotSize > 0 Then ProgressBar.Value = (TotalByte / FileTotSize) * 100
                 Application.DoEvents()
 
             Loop While Not Bytes = 0
@@ -228,6 +230,8 @@ Partial Public Class Form_Main
             Return True
 
         Catch ex As Exception
+            If MyData IsNot Nothing Then MyData.Close()
+            If fStream IsNot Nothing Then fStream.Close()
             Downlabel.Text = "다운로드 실패"
             Application.DoEvents()
             Return False
@@ -320,6 +324,7 @@ Partial Public Class Form_Main
             End If
             Process.Start(Application.StartupPath + ".\LanlenixTogetherUserManager.exe")
         Catch ex As Exception
+            ShowMessageBox(Me, "quarivio 투게더 서버 관리자", "사용자관리 프로그램(LanlenixTogetherUserManager.exe)을 실행할 수 없습니다.", "", True)
 
         End Try
     End Sub
@@ -374,6 +379,8 @@ Partial Public Class Form_Main
             Else
                 로컬디비설치()
             End If
+        Else
+            로컬디비설치()
         End If
     End Sub
 
@@ -468,7 +475,9 @@ Partial Public Class Form_Main
         If ext.Length > 0 Then
             myPath = Application.StartupPath
             Try
-                Process.Start(myPath & "\LanlenixTogetherServer.exe", "-uninstall")
+                Using Uninstall As Process = Process.Start(myPath & "\LanlenixTogetherServer.exe", "-uninstall")
+                    Uninstall.WaitForExit()
+                End Using
             Catch
             End Try
             Delay(500)
@@ -493,6 +502,8 @@ Partial Public Class Form_Main
                 myPath = Application.StartupPath
                 Process.Start(myPath & "\LanlenixTogetherServer.exe", "-install")
             Catch
+                ShowMessageBox(Me, "quarivio 투게더 서버 관리자", "서버를 설치하지 못했습니다.", "", True)
+                Exit Sub
             End Try
             Delay(300)
         End If

@@ -451,7 +451,7 @@ Partial Public Class Form_Main
         For Each key As String In uploadFile.Keys
             Dim filePath As String = uploadFile.[Get](key)
             Dim htBuilder As StringBuilder = New StringBuilder()
-            htBuilder.AppendFormat("--{0}" & vbCrLf & "Content-Disposition: form-data; name=""{1}""; filename=""{2}""" & vbCrLf & " Content-Type: application/octet-stream" & vbCrLf & vbCrLf, boundary, key, filePath)
+            htBuilder.AppendFormat("--{0}" & vbCrLf & "Content-Disposition: form-data; name=""{1}""; filename=""{2}""" & vbCrLf & "Content-Type: application/octet-stream" & vbCrLf & vbCrLf, boundary, key, filePath)
             Dim htBytes As Byte() = Encoding.[Default].GetBytes(htBuilder.ToString())
             bodyLength += htBytes.Length
 

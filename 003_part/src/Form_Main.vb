@@ -287,8 +287,8 @@ Partial Public Class Form_Main
 
 
             End Select
-        Catch
-            If VString = "" Then MsgBox("서버버전을 가져올 수 없습니다.")
+        Catch ex As Exception
+            If VString = "" Then MsgBox("서버버전을 가져올 수 없습니다.") Else MsgBox("서버 업데이트를 하지 못했습니다." & vbCrLf & ex.Message)
         End Try
 
 

@@ -347,15 +347,16 @@ Module Module_Main
     End Sub
 
     ''' <summary>
-    ''' Closing the socket ends the pending BeginAccept, whose callback then runs.
+    ''' Closing the socket ends the pending BeginAccept, whose callback then runs and, with IsService
+    ''' already False, does not listen again.
     ''' </summary>
     Public Sub StopA()
+        IsService = False
+
         If SocketA IsNot Nothing Then
             SocketA.Close()
             SocketA = Nothing
         End If
-
-        IsService = False
     End Sub
 
     ''' <summary>
@@ -367,6 +368,7 @@ Module Module_Main
             Dim xfile As New Class_File(accepted)
             SocketA.BeginAccept(New AsyncCallback(AddressOf ReceiveA), Nothing)
         Catch
+            If Not IsService Then Exit Sub
             If SocketA IsNot Nothing Then
                 SocketA.Close()
                 SocketA = Nothing
@@ -377,6 +379,7 @@ Module Module_Main
                 SocketA.Listen(Integer.MaxValue)
                 SocketA.BeginAccept(New AsyncCallback(AddressOf ReceiveA), Nothing)
             Catch
+                IsService = False
             End Try
         End Try
     End Sub

@@ -43,29 +43,31 @@ Module Module_Process
     ''' <summary>
     ''' Stops the service, runs the service executable with -uninstall, then kills any leftover
     ''' service and console processes. Each step catches its own errors, so a missing service or
-    ''' file does not stop the steps after it.
+    ''' file does not stop the steps after it, nor one process that cannot be killed the others.
     ''' </summary>
     Public Sub ProcessKill()
         If ServiceName.Length > 0 Then
             Try
-                Dim SC As New ServiceController(ServiceName)
-                If SC.Status = ServiceControllerStatus.Running Then
-                    SC.Stop()
-                    ' Waits at most 20 seconds. If the service has not stopped by then, the wait
-                    ' throws, Dispose is skipped, and the process kill below still runs.
-                    SC.WaitForStatus(ServiceControllerStatus.Stopped, New TimeSpan(0, 0, 20))
-                End If
-                SC.Dispose()
+                Using SC As New ServiceController(ServiceName)
+                    If SC.Status = ServiceControllerStatus.Running Then
+                        SC.Stop()
+                        ' Waits at most 20 seconds. If the service has not stopped by then, the wait
+                        ' throws, and the process kill below still runs.
+                        SC.WaitForStatus(ServiceControllerStatus.Stopped, New TimeSpan(0, 0, 20))
+                    End If
+                End Using
             Catch
             End Try
         End If
         If ServiceFile.Length > 0 Then
             Try
-                System.Diagnostics.Process.Start(My.Computer.FileSystem.SpecialDirectories.ProgramFiles & ".\" & ProgramFolder & "\" & ServiceFile, "-uninstall")
+                Using Uninstall As Process = System.Diagnostics.Process.Start(My.Computer.FileSystem.SpecialDirectories.ProgramFiles & ".\" & ProgramFolder & "\" & ServiceFile, "-uninstall")
+                    Uninstall.WaitForExit()
+                End Using
             Catch
             End Try
 
-            ' Gives the uninstall run half a second before the kill loop below.
+            ' The uninstall run has ended, since the kill loop below matches its name too; half a second more.
             Call Delay(500)
 
             Try
@@ -74,11 +76,15 @@ Module Module_Process
                 Dim xProcess As String = Mid(ServiceFile, 1, InStrRev(ServiceFile, ".") - 1)
 
                 For Each PROC As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses()
-                    If PROC.ProcessName = xProcess Then
-                        PROC.Kill()
-                        ' Waits up to 5 seconds for each matching process to exit.
-                        PROC.WaitForExit(5000)
-                    End If
+                    Try
+                        If PROC.ProcessName = xProcess Then
+                            PROC.Kill()
+                            ' Waits up to 5 seconds for each matching process to exit.
+                            PROC.WaitForExit(5000)
+                        End If
+                    Catch
+                    End Try
+                    PROC.Dispose()
                 Next
             Catch
             End Try
@@ -88,10 +94,14 @@ Module Module_Process
             Dim xProcess As String = Mid(ProgramFile, 1, InStrRev(ProgramFile, ".") - 1)
 
             For Each PROC As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses()
-                If PROC.ProcessName = xProcess Then
-                    PROC.Kill()
-                    PROC.WaitForExit(5000)
-                End If
+                Try
+                    If PROC.ProcessName = xProcess Then
+                        PROC.Kill()
+                        PROC.WaitForExit(5000)
+                    End If
+                Catch
+                End Try
+                PROC.Dispose()
             Next
         Catch
         End Try

@@ -125,6 +125,45 @@ Public Class ServiceTests
     End Sub
 
     <Fact>
+    Public Sub ABackupTellsWhatFailedAndRestartsTheServerWhereItCan()
+        OnUI(Sub()
+            Initialize()
+            Dim Source As String = Path.Combine(Path.GetTempPath, "backup-failing")
+            Dim Target As String = Path.Combine(Path.GetTempPath, "backup-failing-copy")
+            Directory.CreateDirectory(Source)
+            File.WriteAllText(Path.Combine(Source, "a.txt"), "a")
+            File.WriteAllText(Path.Combine(Source, "b.txt"), "b")
+            Directory.CreateDirectory(Path.Combine(Target, "a.txt")) ' a folder where a.txt would go
+            ServerInfo.xBackup = Target
+            ServerInfo.xUseLast = False
+            ServerInfo.xUseOver = True
+            Service.Start()
+            Service.WaitForStatus(ServiceControllerStatus.Running, New TimeSpan(0, 0, 30))
+            For Each Missing As Boolean In {False, True}
+                ServerInfo.xSource = If(Missing, Source & "-missing", Source)
+                Answered.Clear()
+                Click(NewMain(), "Button_Backup_Click_1")
+                Assert.Contains("Form_MessageBox", Answered)
+                Assert.Equal(ServiceControllerStatus.Running, Service.Status)
+            Next
+            Assert.Equal("b", File.ReadAllText(Path.Combine(Target, "b.txt")))
+
+            Service.Stop()
+            Service.WaitForStatus(ServiceControllerStatus.Stopped, New TimeSpan(0, 0, 30))
+            Dim InUse As New TcpListener(Net.IPAddress.Any, ServerInfo.ExtendPort) ' the server cannot start again
+            InUse.Start()
+            Try
+                Answered.Clear()
+                Click(NewMain(), "Button_Backup_Click_1")
+            Finally
+                InUse.Stop()
+            End Try
+            Assert.Contains("Form_MessageBox", Answered)
+            Assert.Equal(ServiceControllerStatus.Stopped, Service.Status)
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AutoStartWritesAndDeletesTheRunValues()
         OnUI(Sub()
             Initialize()

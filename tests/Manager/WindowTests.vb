@@ -24,6 +24,22 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub OnlyAFrameworkOf452OrLaterCountsAsInstalled()
+        OnUI(Sub()
+                 Dim Main As Form_Main = NewMain()
+                 For Each Version As String In {"4.5.50938", "4.8.03761"} ' 4.5.1, then the machine's own
+                     Using Full As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\NET Framework Setup\NDP\v4\Full")
+                         Full.SetValue("Version", Version)
+                     End Using
+                     닷넷설치여부 = False
+                     Click(Main, "GetVersionFromRegistry")
+                     Assert.Equal(Version = "4.8.03761", 닷넷설치여부)
+                 Next
+                 Main.Dispose()
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ReinstallingLocalDbDownloadsItsInstaller()
         OnUI(Sub()
                  Dim Installer As String = Path.Combine(Application.StartupPath, "Server Data", "localdb.msi")
