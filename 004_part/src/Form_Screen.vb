@@ -84,6 +84,8 @@ Public Class Form_Screen
     Private Sub Picture_01_MouseUp(sender As Object, e As MouseEventArgs) Handles Picture_01.MouseUp
 
         If xDraw = True Then
+            ' A press and release without a move has had no update yet, so the release point makes one.
+            Picture_01_MouseMove(sender, e)
 
             xDraw = False
 

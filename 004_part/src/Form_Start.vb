@@ -12,6 +12,8 @@ Partial Public Class Form_Start
     End Sub
 
     Private Sub Form_Start_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' A recording still running is stopped and its outline closed, as the stop button does.
+        Button_03_Click(Nothing, Nothing)
         Dispose()
     End Sub
 
@@ -88,15 +90,15 @@ Partial Public Class Form_Start
     Public WithEvents xRec As New Class_Record
     Private Sub xRec_xStop() Handles xRec.xStop
         ' Recorder events may arrive off the UI thread, and Invoke runs the handler on the UI
-        ' thread before returning.
-        Me.Invoke(_Stop)
+        ' thread before returning; a recording stopped by closing ends after the window is gone.
+        If Not IsDisposed Then Me.Invoke(_Stop)
 
     End Sub
     Private Sub xRec_xStart() Handles xRec.xStart
-        Me.Invoke(_Start)
+        If Not IsDisposed Then Me.Invoke(_Start)
     End Sub
     Private Sub xRec_xError() Handles xRec.xError
-        Me.Invoke(_Error)
+        If Not IsDisposed Then Me.Invoke(_Error)
     End Sub
     Private Sub Rec_Stop()
         Label_01.Text = "녹화 도구 - [정지됨]"

@@ -9,17 +9,19 @@ Module Module_Reg
     Public Function ReadData(ByVal Key As String, ByVal Name As String, ByVal Value As Object) As Object
 
         Try
-            ReadData = Registry.CurrentUser.CreateSubKey(Key).GetValue(Name)
+            Using SubKey As RegistryKey = Registry.CurrentUser.CreateSubKey(Key)
+                ReadData = SubKey.GetValue(Name)
 
-            If ReadData Is Nothing Then
+                If ReadData Is Nothing Then
 
-                Registry.CurrentUser.CreateSubKey(Key).SetValue(Name, Value)
+                    SubKey.SetValue(Name, Value)
 
-                ReadData = Value
-            Else
+                    ReadData = Value
+                Else
 
-                Registry.CurrentUser.Close()
-            End If
+                    Registry.CurrentUser.Close()
+                End If
+            End Using
 
         Catch
 
@@ -31,7 +33,9 @@ Module Module_Reg
     Public Function WriteData(ByVal Key As String, ByVal Name As String, ByVal Value As Object) As Boolean
 
         Try
-            Registry.CurrentUser.CreateSubKey(Key).SetValue(Name, Value)
+            Using SubKey As RegistryKey = Registry.CurrentUser.CreateSubKey(Key)
+                SubKey.SetValue(Name, Value)
+            End Using
             Registry.CurrentUser.Close()
 
             Return True
@@ -47,7 +51,9 @@ Module Module_Reg
         Try
             ' OpenSubKey returns Nothing for a missing key, so that case ends in the catch, like a
             ' missing value does.
-            Registry.CurrentUser.OpenSubKey(Key, True).DeleteValue(Name)
+            Using SubKey As RegistryKey = Registry.CurrentUser.OpenSubKey(Key, True)
+                SubKey.DeleteValue(Name)
+            End Using
             Registry.CurrentUser.Close()
 
             Return True

@@ -15,9 +15,9 @@ Public Class RecordTests
     End Sub
 
     ''' <summary>
-    ''' Starts the recorder with a drag from (Xa, Ya) to (Xb, Yb) over a red window at Red, and stops it after two seconds.
+    ''' Starts the recorder with a drag from (Xa, Ya) to (Xb, Yb), and waits until it has recorded two seconds.
     ''' </summary>
-    Private Shared Function RecordDrag(ByVal Xa As Integer, ByVal Ya As Integer, ByVal Xb As Integer, ByVal Yb As Integer, ByVal Red As Rectangle) As Form_Start
+    Private Shared Function Recording(ByVal Xa As Integer, ByVal Ya As Integer, ByVal Xb As Integer, ByVal Yb As Integer) As Form_Start
         Dim Start As Form_Start = My.MyProject.Forms.Form_Start
         Dim Drag As New Timer With {.Interval = 500}
         AddHandler Drag.Tick, Sub()
@@ -28,11 +28,19 @@ Public Class RecordTests
                                   Run(Selection, "Picture_01_MouseUp", Selection.Picture_01, New MouseEventArgs(MouseButtons.Left, 1, Xb, Yb, 0))
                               End Sub
         Drag.Start()
-        Dim Below As New Form With {.BackColor = Color.Red, .FormBorderStyle = FormBorderStyle.None, .StartPosition = FormStartPosition.Manual, .Bounds = Red}
-        Below.Show()
         Start.Show()
         Assert.Contains("[녹화중]", Start.Label_01.Text)
         WaitFor(Function() Start.Label_01.Text.Contains("00:00:02"))
+        Return Start
+    End Function
+
+    ''' <summary>
+    ''' Records a drag from (Xa, Ya) to (Xb, Yb) over a red window at Red, and stops it after two seconds.
+    ''' </summary>
+    Private Shared Function RecordDrag(ByVal Xa As Integer, ByVal Ya As Integer, ByVal Xb As Integer, ByVal Yb As Integer, ByVal Red As Rectangle) As Form_Start
+        Dim Below As New Form With {.BackColor = Color.Red, .FormBorderStyle = FormBorderStyle.None, .StartPosition = FormStartPosition.Manual, .Bounds = Red}
+        Below.Show()
+        Dim Start As Form_Start = Recording(Xa, Ya, Xb, Yb)
         Run(Start, "Button_03_Click", Nothing, EventArgs.Empty)
         WaitFor(Function() Start.Label_01.Text.Contains("[정지됨]"))
         Assert.Equal("녹화 도구 - [정지됨]", Start.Label_01.Text)
@@ -63,6 +71,25 @@ Public Class RecordTests
         Start.xRec.Start("/proc/unwritable/clip.mp4", Start.xArea)
         Assert.Equal("녹화 도구 - [녹화오류]", Start.Label_01.Text)
         Start.Close()
+    End Sub
+
+    <Fact>
+    Public Sub APressAndReleaseWithoutAMoveSelectsWhereItWasMade()
+        Dim Selection As New Form_Screen With {.xBmpA = New Bitmap(200, 200), .xBmpB = New Bitmap(200, 200)}
+        Run(Selection, "Picture_01_MouseDown", Selection.Picture_01, New MouseEventArgs(MouseButtons.Left, 1, 40, 50, 0))
+        Run(Selection, "Picture_01_MouseUp", Selection.Picture_01, New MouseEventArgs(MouseButtons.Left, 1, 40, 50, 0))
+        Assert.Equal(New Point(41, 51), My.MyProject.Forms.Form_Start.xArea.Location)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheWindowWhileItRecordsStopsTheEncoderAndTheOutline()
+        Dim Start As Form_Start = Recording(10, 20, 111, 70)
+        Dim Outline As Form_Area = My.MyProject.Forms.Form_Area
+        Start.Close()
+        WaitFor(Function() Not Process.GetProcessesByName("ffmpeg").Any)
+        Assert.Empty(Process.GetProcessesByName("ffmpeg"))
+        Assert.True(Outline.IsDisposed)
+        Probe(Start.Label1.Text, 0, 0) ' asserts that the clip lasts a second or more
     End Sub
 
     <Fact>
