@@ -272,6 +272,7 @@ Public Module Module_Server
         Dim DestinationList() As String
         Dim Sql As String
         Dim AlarmNo As Integer = 1
+        SendMemo = False
 
         Try
             DestinationID = Replace(DestinationID, ",", vbETX)
