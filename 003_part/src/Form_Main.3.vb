@@ -486,10 +486,14 @@ Partial Public Class Form_Main
 
                 Dim p As Process
                 For Each p In Process.GetProcesses
-                    If p.ProcessName = processName Then
-                        p.Kill()
-                        p.WaitForExit(5000)
-                    End If
+                    Try
+                        If p.ProcessName = processName Then
+                            p.Kill()
+                            p.WaitForExit(5000)
+                        End If
+                    Catch
+                    End Try
+                    p.Dispose()
                 Next p
 
             Catch
