@@ -26,7 +26,7 @@ ndp="/etc/mono/registry/LocalMachine/software/microsoft/net framework setup/ndp/
 mkdir -p "$ndp"
 printf '<values>\n<value name="Install"\ntype="int">1</value>\n<value name="Version"\ntype="string">4.8.03761</value>\n</values>\n' > "$ndp/values.xml"
 touch 'out/server/c:\Program Files\Microsoft SQL Server\120\Tools\Binn\SqlLocalDB.exe'
-[ -f out/server/LanlenixMessenger.mdf ] || mono out/server/SqlClientStandIn.exe out/server/LanlenixMessenger.mdf 002_My/src/Schema.sql
+[ -f out/server/LanlenixMessenger.mdf ] || mono out/server/SqlClientStandIn.exe out/server/LanlenixMessenger.mdf src/Server/Schema.sql
 [ -f out/server/LanlenixMessenger_log.ldf ] || head -c 1024 /dev/zero > out/server/LanlenixMessenger_log.ldf
 # A machine without a sound card gets ALSA's null device: Mono's SoundPlayer otherwise spins on a pool
 # thread for good at each message box's sound, and enough of them starve the manager's web requests.
