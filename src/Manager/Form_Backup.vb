@@ -3,7 +3,7 @@ Imports System.ServiceProcess
 
 Public Class Form_Backup
 
-    Private Sub Form_Login_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form_Backup_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Call ReduceMemory()
         MyBase.Dispose()
     End Sub

@@ -66,7 +66,7 @@ Partial Public Class Form_Main
         Me.Left = (wa.Width \ 2) - Me.Width
 
         Initialize()  '정보 가져오기
-        pingip()
+        DisplayHostIP()
         With ServerInfo
             TextBox1.Text = .ConnectionString
             TextBox2.Text = .FileStorageFolder
@@ -80,7 +80,7 @@ Partial Public Class Form_Main
             시도.Text = .SidoName
             Label22.Text = .IsResi
 
-            AutoStartCheck.Checked = ServerInfo.AutoStrat
+            AutoStartCheck.Checked = ServerInfo.AutoStart
 
             Dim STP As String = System.Windows.Forms.Application.StartupPath  '시스템 경로 추가
 
@@ -294,7 +294,7 @@ Partial Public Class Form_Main
 
     End Sub
 
-    Private Sub pingip()
+    Private Sub DisplayHostIP()
         '내아이피 디스플레이
         Dim strHostName As String
         strHostName = System.Net.Dns.GetHostName()

@@ -166,7 +166,7 @@ Partial Class Form_MessageBox
         Me.ToolTip1.InitialDelay = 100
         Me.ToolTip1.ReshowDelay = 100
         '
-        'MiniMessageBox
+        'Form_MessageBox
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.White

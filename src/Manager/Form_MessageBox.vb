@@ -1,19 +1,19 @@
 Public Class Form_MessageBox
     Public AutoCloseFlag As Boolean = True
-    Private Sub MiniMessageBox_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form_MessageBox_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ReduceMemory()
         '현재 폼에 할당된 메모리를 반환 시킴(메모리 정리)
         Me.Dispose()
     End Sub
 
-    Private Sub MiniMessageBox_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub Form_MessageBox_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview is on, so these keys reach the form even when a child control has focus.
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Escape Then
             Me.Close()
         End If
     End Sub
 
-    Private Sub MiniMessageBox_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Form_MessageBox_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' For example, a main form at Left 801 gives 400.5, which is stored as 400.
         Me.Left = Form_Main.Left / 2
 

@@ -5,7 +5,7 @@ Public Class Form_QuetionBox
     ''' </summary>
     Public Result As Boolean = False
 
-    Private Sub MiniQuetionBox_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form_QuetionBox_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         ReduceMemory()
         Dispose()
@@ -16,7 +16,7 @@ Public Class Form_QuetionBox
     ''' KeyPreview sends keys here before the focused control, so Enter answers yes wherever focus
     ''' sits.
     ''' </summary>
-    Private Sub MiniQuetionBox_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub Form_QuetionBox_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Enter Then
             Result = True
             Close()
@@ -26,7 +26,7 @@ Public Class Form_QuetionBox
         End If
     End Sub
 
-    Private Sub MiniQuetionBox_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub Form_QuetionBox_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         ' The title label's background is transparent, which shows only its parent, so it is moved
         ' onto the title bar image. Its location (4, 5) then counts from that image.

@@ -3,7 +3,7 @@ Public Class Form_Setting
         ' KeyPreview is on, so Escape closes the form even when a child control has focus.
         If e.KeyCode = Keys.Escape Then Me.Close()
     End Sub
-    Private Sub Form_Login_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form_Setting_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ReduceMemory()
         Me.Dispose()
     End Sub

@@ -49,7 +49,7 @@ Module Module_Main
         Dim KeepDay As Integer '주소록 온라인상태유지기간
         Dim KeepDayB As Integer '대화내용 보관기간
         Dim KeepDayC As Integer '일정 보관기간
-        Dim AutoStrat As Boolean '자동시작
+        Dim AutoStart As Boolean '자동시작
 
         Dim xSource As String '원본경로
         Dim xBackup As String '백업경로
@@ -100,7 +100,7 @@ Module Module_Main
             .SidoName = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "SidoName", ""), String)
             .IsResi = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "IsResi", "현재상태: 미등록"), String)
             .KeepDay = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "KeepDay", 545), Integer)
-            .AutoStrat = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "AutoStart", True), Boolean)
+            .AutoStart = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "AutoStart", True), Boolean)
 
             .xSource = Application.StartupPath
             .xBackup = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xBackup", ""), String)

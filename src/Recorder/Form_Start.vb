@@ -59,22 +59,22 @@ Partial Public Class Form_Start
         xArea.Size = New Size(Math.Min(xArea.Width, Bounds.Width), Math.Min(xArea.Height, Bounds.Height))
         xArea.Location = New Point(Math.Min(xArea.X, Bounds.Right - xArea.Width), Math.Min(xArea.Y, Bounds.Bottom - xArea.Height))
         ' The outline window sits 3 px outside the area on each side, so 104 wide gives 110.
-        Form_area.Left = xArea.Left - 3
-        Form_area.Top = xArea.Top - 3
-        Form_area.Width = xArea.Width + 6
-        Form_area.Height = xArea.Height + 6
+        Form_Area.Left = xArea.Left - 3
+        Form_Area.Top = xArea.Top - 3
+        Form_Area.Width = xArea.Width + 6
+        Form_Area.Height = xArea.Height + 6
         ' Only the 3 px outline is the window's own: the area inside shows the screen, and so is recorded.
-        Dim Outline As New Region(New Rectangle(0, 0, Form_area.Width, Form_area.Height))
+        Dim Outline As New Region(New Rectangle(0, 0, Form_Area.Width, Form_Area.Height))
         Outline.Exclude(New Rectangle(3, 3, xArea.Width, xArea.Height))
-        Form_area.Region = Outline
-        Form_area.Show()
+        Form_Area.Region = Outline
+        Form_Area.Show()
         Dim Str As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\dravazo." & "\" & Format(Now, "yyyyMMddHHmmss") & ".mp4"
         Label1.Text = Str
         xRec.Start(Str, xArea)
     End Sub
     Private Sub Button_03_Click(sender As Object, e As EventArgs) Handles Button_03.Click
         xRec.Stop()
-        Form_area.Close()
+        Form_Area.Close()
     End Sub
     Private Sub Timer_01_Tick(sender As Object, e As EventArgs) Handles Timer_01.Tick
 

@@ -692,7 +692,7 @@ Public Class Class_Process
     ''' <summary>
     ''' Records a stored file in FileA under the next number from MaxA, and answers the number.
     ''' </summary>
-    Public Sub VBDB(ByVal ProcessInfo As ProcessInfoType)
+    Public Sub ProcessFileRecord(ByVal ProcessInfo As ProcessInfoType)
         Dim Name As String = Items(ProcessInfo, Crypt4)(0)
         Dim FilePath As String = StorePath(ServerInfo.FileStorageFolder1, Name)
         If FilePath Is Nothing OrElse Not IO.File.Exists(FilePath) Then

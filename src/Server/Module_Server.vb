@@ -256,10 +256,10 @@ Public Module Module_Server
             If ServerInfo.KeepDayC > 0 Then
                 Dim DelDate As String = Format(DateAdd(DateInterval.Day, -ServerInfo.KeepDayC, Now), "yyyyMMdd000000")
 
-                For Each sdfolder As String In System.IO.Directory.EnumerateFiles(ServerInfo.FileStorageFolder1)
+                For Each StoredFile As String In System.IO.Directory.EnumerateFiles(ServerInfo.FileStorageFolder1)
                     Try
-                        If Format(New System.IO.FileInfo(sdfolder).CreationTime, "yyyyMMddHHmmss") < DelDate Then
-                            My.Computer.FileSystem.DeleteFile(sdfolder)
+                        If Format(New System.IO.FileInfo(StoredFile).CreationTime, "yyyyMMddHHmmss") < DelDate Then
+                            My.Computer.FileSystem.DeleteFile(StoredFile)
                         End If
                     Catch
                     End Try
@@ -312,19 +312,19 @@ Public Module Module_Server
                     SqlCommand.DBCommand.Parameters.Clear()
                 End Try
 
-                For Each DoB As String In DestinationList
-                    If DoB IsNot Nothing Then
-                        If DoB.Length > 0 Then
+                For Each Destination As String In DestinationList
+                    If Destination IsNot Nothing Then
+                        If Destination.Length > 0 Then
                             Sql = "Insert Into TB_SendDetailMemoBox (MemoID, DestinationID, ReadFlag, MemoDate) Values (@MemoID, @DestinationID, '0', '')"
                             SqlCommand.Close()
                             Try
                                 With SqlCommand
                                     .DBCommand.CommandText = Sql
                                     .DBCommand.Parameters.Add("@MemoID", SqlDbType.VarChar, MemoID.Length)
-                                    .DBCommand.Parameters.Add("@DestinationID", SqlDbType.VarChar, DoB.Length)
+                                    .DBCommand.Parameters.Add("@DestinationID", SqlDbType.VarChar, Destination.Length)
 
                                     .DBCommand.Parameters.Item("@MemoID").Value = MemoID
-                                    .DBCommand.Parameters.Item("@DestinationID").Value = DoB
+                                    .DBCommand.Parameters.Item("@DestinationID").Value = Destination
 
                                     .DBCommand.ExecuteNonQuery()
                                 End With
@@ -339,7 +339,7 @@ Public Module Module_Server
                                     .DBCommand.CommandText = "Insert Into TB_GetMemoBox (MemoID, DestinationID, SenderID, MemoTitle, MemoData, FontInfo, FileName, ReadFlag, MemoDate, L5) " &
                                                              "Values (@MemoID, @DestinationID, @SenderID, @MemoTitle, @MemoData, @FontInfo, @FileName, @ReadFlag, @MemoDate, @L5)"
                                     .DBCommand.Parameters.Add("@MemoID", SqlDbType.VarChar, MemoID.Length)
-                                    .DBCommand.Parameters.Add("@DestinationID", SqlDbType.VarChar, DoB.Length)
+                                    .DBCommand.Parameters.Add("@DestinationID", SqlDbType.VarChar, Destination.Length)
                                     .DBCommand.Parameters.Add("@SenderID", SqlDbType.VarChar, SenderID.Length)
                                     .DBCommand.Parameters.Add("@MemoTitle", SqlDbType.NVarChar, MemoTitle.Length)
                                     .DBCommand.Parameters.Add("@MemoData", SqlDbType.Text, MemoData.Length)
@@ -350,7 +350,7 @@ Public Module Module_Server
                                     .DBCommand.Parameters.Add("@L5", SqlDbType.NVarChar, L5.Length)
 
                                     .DBCommand.Parameters.Item("@MemoID").Value = MemoID
-                                    .DBCommand.Parameters.Item("@DestinationID").Value = DoB
+                                    .DBCommand.Parameters.Item("@DestinationID").Value = Destination
                                     .DBCommand.Parameters.Item("@SenderID").Value = SenderID
                                     .DBCommand.Parameters.Item("@MemoTitle").Value = MemoTitle
                                     .DBCommand.Parameters.Item("@MemoData").Value = MemoData
@@ -372,12 +372,12 @@ Public Module Module_Server
 
             End If
 
-            For Each DoB As String In DestinationList
-                If DoB.Length > 0 Then
-                    Dim MSG As String = "A" & "S" & AlarmNo.ToString & Crypt2.EncryptData(MemoID & vbSTX & SenderID & vbSTX & DoB & vbSTX & FontInfo & vbSTX & MemoData & vbSTX & FileName & vbSTX & MemoTitle & vbSTX & DestinationID & vbSTX & L5)
+            For Each Destination As String In DestinationList
+                If Destination.Length > 0 Then
+                    Dim MSG As String = "A" & "S" & AlarmNo.ToString & Crypt2.EncryptData(MemoID & vbSTX & SenderID & vbSTX & Destination & vbSTX & FontInfo & vbSTX & MemoData & vbSTX & FileName & vbSTX & MemoTitle & vbSTX & DestinationID & vbSTX & L5)
                     SyncLock UserClassList
                         Try
-                            UserClassList(DoB).SendData(MSG)
+                            UserClassList(Destination).SendData(MSG)
                         Catch
                         End Try
                     End SyncLock
@@ -679,7 +679,7 @@ Public Module Module_Server
                         Case "TD"
                             ServerProcess.ProcessFolder(ProcessInfo)
                         Case "TE"
-                            ServerProcess.VBDB(ProcessInfo)
+                            ServerProcess.ProcessFileRecord(ProcessInfo)
                         Case "WA", "WB", "WC"
                             ServerProcess.ProcessFileList(ProcessInfo)
                         Case "XA"
@@ -772,14 +772,14 @@ Public Module Module_Server
                                 End Try
                             End If
 
-                            Dim DoB() As String = Split(FileName, vbETX)
+                            Dim Files() As String = Split(FileName, vbETX)
 
-                            For i As Integer = 0 To DoB.Length - 3 Step 2
-                                If DoB(i) <> "" Then
-                                    Work &= "F" & DoB(i) & vbETX
+                            For i As Integer = 0 To Files.Length - 3 Step 2
+                                If Files(i) <> "" Then
+                                    Work &= "F" & Files(i) & vbETX
 
-                                    Dim SourceFile As String = ServerInfo.FileStorageFolder & "\" & MemoID & "_" & DoB(i)
-                                    Dim TargetFile As String = ServerInfo.FileStorageFolder & "\" & MemoID & "\" & DoB(i)
+                                    Dim SourceFile As String = ServerInfo.FileStorageFolder & "\" & MemoID & "_" & Files(i)
+                                    Dim TargetFile As String = ServerInfo.FileStorageFolder & "\" & MemoID & "\" & Files(i)
                                     Try
                                         If IsInsideFolder(ServerInfo.FileStorageFolder, SourceFile) AndAlso IsInsideFolder(MemoFolder, TargetFile) Then
                                             My.Computer.FileSystem.MoveFile(SourceFile, TargetFile, True)
@@ -811,12 +811,12 @@ Public Module Module_Server
                                 End Try
                             End If
 
-                            Dim DoB() As String = Split(FileName, vbETX)
-                            For i As Integer = 0 To DoB.Length - 3 Step 2
-                                If DoB(i) <> "" Then
-                                    Work &= "F" & DoB(i) & vbETX
-                                    Dim SourceFile As String = ServerInfo.FileStorageFolder & "\" & MemoID & "_" & DoB(i)
-                                    Dim TargetFile As String = ServerInfo.FileStorageFolder & "\" & MemoID & "\" & DoB(i)
+                            Dim Files() As String = Split(FileName, vbETX)
+                            For i As Integer = 0 To Files.Length - 3 Step 2
+                                If Files(i) <> "" Then
+                                    Work &= "F" & Files(i) & vbETX
+                                    Dim SourceFile As String = ServerInfo.FileStorageFolder & "\" & MemoID & "_" & Files(i)
+                                    Dim TargetFile As String = ServerInfo.FileStorageFolder & "\" & MemoID & "\" & Files(i)
                                     Try
                                         If IsInsideFolder(ServerInfo.FileStorageFolder, SourceFile) AndAlso IsInsideFolder(MemoFolder, TargetFile) Then
                                             My.Computer.FileSystem.MoveFile(SourceFile, TargetFile, True)
@@ -849,11 +849,11 @@ Public Module Module_Server
                                 End Try
                             End If
 
-                            Dim DoB() As String = Split(FileName, vbSTX)
-                            For i As Integer = 0 To DoB.Length - 1
-                                If DoB(i) <> "" Then
-                                    Dim SourceFile As String = ServerInfo.FileStorageFolder1 & "\" & DoB(i)
-                                    Dim TargetFile As String = ServerInfo.FileStorageFolder1 & "\" & FolderName & "\" & Mid(DoB(i), 15)
+                            Dim Files() As String = Split(FileName, vbSTX)
+                            For i As Integer = 0 To Files.Length - 1
+                                If Files(i) <> "" Then
+                                    Dim SourceFile As String = ServerInfo.FileStorageFolder1 & "\" & Files(i)
+                                    Dim TargetFile As String = ServerInfo.FileStorageFolder1 & "\" & FolderName & "\" & Mid(Files(i), 15)
                                     Try
                                         If IsInsideFolder(ServerInfo.FileStorageFolder1, SourceFile) AndAlso IsInsideFolder(PlanFolder, TargetFile) Then
                                             My.Computer.FileSystem.MoveFile(SourceFile, TargetFile, True)
