@@ -77,11 +77,11 @@ Public Class Form_Down
             DownloaderLabel2.Text = "서버 접속중.."
             Application.DoEvents()
             Threading.Thread.Sleep(500)
-            DownloadRequest = CType(System.Net.WebRequest.Create(URL), System.Net.HttpWebRequest)
+            DownloadRequest = System.Net.WebRequest.Create(URL)
             DownloaderLabel2.Text = "정보 수신중.."
             Application.DoEvents()
             Threading.Thread.Sleep(500)
-            DownResponse = CType(DownloadRequest.GetResponse, System.Net.HttpWebResponse)
+            DownResponse = DownloadRequest.GetResponse
             DownstreamStream = DownloadRequest.GetResponse.GetResponseStream()
             FileSize = CInt(DownResponse.ContentLength)
             DownloaderLabel2.Text = "다운로드중.."

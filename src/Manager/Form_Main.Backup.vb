@@ -102,7 +102,7 @@ Partial Public Class Form_Main
 
     Private Sub Panel_Main_MouseMove(sender As Object, e As MouseEventArgs) Handles Panel_Main.MouseMove
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
-            ControlDrag(CInt(Me.Handle))
+            ControlDrag(Me.Handle)
         End If
     End Sub
 

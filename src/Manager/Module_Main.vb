@@ -84,35 +84,35 @@ Module Module_Main
         DES.IV = DESKey
 
         With ServerInfo
-            .ServicePort = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ServicePort", ServicePort), Integer)
-            .ExtendPort = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ExtendPort", ExtendPort), Integer)
-            .FileStorageFolder = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "FileStorage", ""), String)
-            .ConnectionString = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ConnectionString", "server=;database=;uid=;pwd="), String)
-            .MessengerVersion = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "MessengerVersion", ""), String)
-            .MessengerURL = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "MessengerURL", ""), String)
+            .ServicePort = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ServicePort", ServicePort)
+            .ExtendPort = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ExtendPort", ExtendPort)
+            .FileStorageFolder = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "FileStorage", "")
+            .ConnectionString = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ConnectionString", "server=;database=;uid=;pwd=")
+            .MessengerVersion = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "MessengerVersion", "")
+            .MessengerURL = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "MessengerURL", "")
             ' The manager ID is fixed. Only the password comes from the registry.
             .ManagerID = "administrator"
             ' A stored value that fails to decode or decrypt yields an empty password, because
             ' DecryptData returns "" on any failure.
-            .ManagerPassword = DecryptData(CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ManagerPassword", ""), String))
-            .SiteName = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "SiteName", ""), String)
+            .ManagerPassword = DecryptData(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ManagerPassword", ""))
+            .SiteName = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "SiteName", "")
             .SchoolName = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "SchoolName", ""), String)
             .SidoName = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "SidoName", ""), String)
             .IsResi = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "IsResi", "현재상태: 미등록"), String)
-            .KeepDay = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "KeepDay", 545), Integer)
-            .AutoStart = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "AutoStart", True), Boolean)
+            .KeepDay = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "KeepDay", 545)
+            .AutoStart = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "AutoStart", True)
 
             .xSource = Application.StartupPath
-            .xBackup = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xBackup", ""), String)
-            .xUseLast = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xUseLast", False), Boolean)
-            .xLastDay = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xLastDay", 7), Integer)
-            .xUseOver = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xUseOver", True), Boolean)
-            .xUseAuto = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xUseAuto", False), Boolean)
-            .xWeek = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xWeek", "1000000"), String)
-            .xHour = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xHour", 3), Integer)
-            .xMin = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xMin", 0), Integer)
-            .ServerT = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ServerT", True), Boolean)
-            .ServerF = CType(ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ServerF", True), Boolean)
+            .xBackup = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xBackup", "")
+            .xUseLast = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xUseLast", False)
+            .xLastDay = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xLastDay", 7)
+            .xUseOver = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xUseOver", True)
+            .xUseAuto = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xUseAuto", False)
+            .xWeek = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xWeek", "1000000")
+            .xHour = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xHour", 3)
+            .xMin = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "xMin", 0)
+            .ServerT = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ServerT", True)
+            .ServerF = ReadRegKey("Software\LanlenixInfo\LanlenixTogetherServer", "ServerF", True)
 
             Dim xRoot As String
             ' The file listener port is fixed at 38003 and is not read from the registry, unlike
@@ -127,8 +127,8 @@ Module Module_Main
 
             ' The thread minimums come from a separate registry key. The default is 200 worker and
             ' 200 completion-port threads.
-            .xThrA = CType(ReadRegKey("Software\LanlenixInfo\File Server", "xThrA", 200), Integer)
-            .xThrB = CType(ReadRegKey("Software\LanlenixInfo\File Server", "xThrB", 200), Integer)
+            .xThrA = ReadRegKey("Software\LanlenixInfo\File Server", "xThrA", 200)
+            .xThrB = ReadRegKey("Software\LanlenixInfo\File Server", "xThrB", 200)
         End With
         ' If either value is out of the pool's allowed range, the minimums stay unchanged. The
         ' Boolean result is ignored.
