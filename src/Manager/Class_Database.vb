@@ -47,10 +47,9 @@ Public Class Class_Database
     End Function
 
     Public Function ServerConnect() As Boolean
-        Dim iPort As Long = 38000
         Try
             UserSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
-            UserSocket.Connect(MessengerServerIP, CInt(iPort))
+            UserSocket.Connect(MessengerServerIP, ServicePort)
             Return True
         Catch ex As Exception
             Return False

@@ -91,7 +91,7 @@ Partial Public Class Form_Main
                 IO.Directory.CreateDirectory(STP & "\Server Data")
             End If
 
-            TextBox3.Text = "38000"
+            TextBox3.Text = ServicePort
 
 
         End With

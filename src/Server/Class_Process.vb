@@ -158,7 +158,7 @@ Public Class Class_Process
                 Dim Rows As New Text.StringBuilder(Format(.FieldCount, "000"))
                 Do While .ReadNext
                     For i As Integer = 0 To .FieldCount - 1
-                        Rows.Append(.Read(i) & Chr(4))
+                        Rows.Append(.Read(i) & vbEOT)
                     Next
                 Loop
                 Answer(ProcessInfo, Crypt4, "ME11" & Rows.ToString)
@@ -205,7 +205,7 @@ Public Class Class_Process
         Dim Row As String = String.Empty
         With ProcessInfo.ProcessClass.Database
             For i As Integer = 0 To .FieldCount - 1
-                Row &= .Read(i) & Chr(4)
+                Row &= .Read(i) & vbEOT
             Next
         End With
         Answer(ProcessInfo, Crypt4, "ML1" & Row)
