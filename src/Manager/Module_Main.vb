@@ -341,8 +341,7 @@ Module Module_Main
 
             IsService = True
         Catch ex As Exception
-            Dim xStr As String = ex.ToString
-            MsgBox(xStr)
+            MsgBox(ex.ToString)
         End Try
     End Sub
 
