@@ -7,7 +7,9 @@ if [ -z "$TEST_NAMESPACE" ]; then bash build.sh; TEST_NAMESPACE=1 exec unshare -
 ip link set lo up
 export MONO_IOMAP=all http_proxy=http://127.0.0.1:8088
 pkill -f "mono-service.exe.*LanlenixTogetherServer" || true
-(mono out/stubs/WebHost.exe 8088 out/web &)
+# The web stand-in ends with the tests, passed or failed.
+mono out/stubs/WebHost.exe 8088 out/web &
+trap "kill $!" EXIT
 mkdir -p "$HOME/dravazo" && ln -sfn dravazo "$HOME/dravazo."
 cd out/server
 for tests in Manager.Tests.dll Server.Tests.dll ../recorder/Recorder.Tests.dll; do
